@@ -1,0 +1,6 @@
+namespace design
+{
+    partial class Form1
+    {
+    }
+}
