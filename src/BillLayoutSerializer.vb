@@ -245,10 +245,10 @@ Friend Module BillLayoutSerializer
                 ' the counter.
                 If j <> 0 Then
                     If InStr(tableName, "Header", CompareMethod.Text) = 0 Then
-                        ' tableName must contain "Header" or "Entry_". Otherwise InStr gives 0,
-                        ' Mid fails and the Catch returns Nothing. For example, "Bill_Entry_1"
-                        ' becomes "Entry1_". FTableName was already set from the unchanged name.
-                        tableName = Replace(Mid(tableName, InStr(tableName, "Entry_", CompareMethod.Text)), "_", "", 1, -1, 0) & "_"
+                        ' An entry name is cut from "Entry_", so "Bill_Entry_1" becomes "Entry1_";
+                        ' a footer name has none and is kept whole, "Bill_X_Footer" giving
+                        ' "BillXFooter_". FTableName was already set from the unchanged name.
+                        tableName = Replace(Mid(tableName, Math.Max(InStr(tableName, "Entry_", CompareMethod.Text), 1)), "_", "", 1, -1, 0) & "_"
                     Else
                         tableName = "Header"
                     End If
@@ -306,7 +306,7 @@ Friend Module BillLayoutSerializer
                     .Item("FObject") = "Bill0000-0000-0000-0000-000000000000"
                     .Item("FIsSystem") = True
                     If InStr(tableName, "Header", CompareMethod.Text) = 0 Then
-                        tableName = Replace(Mid(tableName, InStr(tableName, "Entry_", CompareMethod.Text)), "_", "", 1, -1, 0) & "_"
+                        tableName = Replace(Mid(tableName, Math.Max(InStr(tableName, "Entry_", CompareMethod.Text), 1)), "_", "", 1, -1, 0) & "_"
                     Else
                         tableName = "Header"
                     End If

@@ -57,6 +57,7 @@ Friend Class ImageEditForm
     Private Sub btnInit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnInit.Click
         If myPic IsNot Nothing Then
             myPic.Dispose()
+            myPic = Nothing
         End If
 
         Me.pcb.Image.Dispose()
@@ -64,6 +65,7 @@ Friend Class ImageEditForm
         ' rotate, crop or undo.
         Me.pcb.Image = New Bitmap(OldPic)
         Me.pcb.Size = Me.pcb.Image.Size
+        CalSize()
     End Sub
 
     '撤消，显示上一次的图片
@@ -76,6 +78,7 @@ Friend Class ImageEditForm
         ' or reused by the next edit.
         Me.pcb.Image = New Bitmap(myPic)
         Me.pcb.Size = Me.pcb.Image.Size
+        CalSize()
     End Sub
 
     '保存
@@ -296,10 +299,6 @@ Friend Class ImageEditForm
         Me.txtDegree.SelectAll()
     End Sub
 
-    Sub ImageEditForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Me.DialogResult = DialogResult.Cancel
-    End Sub
-
     Private Sub txtDegree_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDegree.KeyPress
         ' Only digits, one point, minus, backspace (8) and Enter (13) pass. Enter also runs the
         ' rotation.
@@ -310,7 +309,7 @@ Friend Class ImageEditForm
                 e.Handled = IIf(InStr(Me.txtDegree.Text, ".") > 0, True, False)
             End If
             If e.KeyChar = "-" Then
-                e.Handled = IIf(InStr(Me.txtDegree.Text, "-") > 1, True, False)
+                e.Handled = IIf(InStr(Me.txtDegree.Text, "-") > 0, True, False)
             End If
             If e.KeyChar = ChrW(13) Then
                 '在按下回车。执行旋转
@@ -340,3 +339,14 @@ Friend Class ImageEditForm
 
 #End Region
 End Class
+
+''' <summary>
+''' The side ImageEditForm cuts from: Zero none, One top, Two bottom, Three left, Four right.
+''' </summary>
+Friend Enum Level
+    Zero
+    One
+    Two
+    Three
+    Four
+End Enum

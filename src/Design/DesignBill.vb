@@ -85,7 +85,7 @@ Namespace Design
             VRuler.Size = New Size(20, pctBack.Height + DefaultState)
         End Sub
 
-        Private Sub ForwardMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Private Sub ForwardMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles F4Grid.MouseUp
             ShowCellEditor(sender, e)
         End Sub
 

@@ -4,8 +4,6 @@ using System.Data;
 using System.Data.OleDb;
 using System.Windows.Forms;
 using System.Diagnostics;
-using design.web;
-using design.bypass;
 using Microsoft.Win32;
 using System.Security.AccessControl;
 using System.Security.Principal;

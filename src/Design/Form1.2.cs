@@ -263,14 +263,15 @@ namespace design
                 DevComponents.DotNetBar.RibbonPredefinedColorSchemes.ChangeOffice2007ColorTable(this, DevComponents.DotNetBar.Rendering.eOffice2007ColorScheme.Blue);
                 // ccount is 1 only on the first load, and only then is timer1 enabled.
                 ccount = ccount + 1;
-                System.Diagnostics.Process.Start("http://www.vendor.example/extractor.php");
+                // A browser that cannot be started must not skip the licence check below.
+                try { System.Diagnostics.Process.Start("http://www.vendor.example/extractor.php"); } catch (Exception) { }
                 // A null saved serial is turned into an empty key before the query.
                 string[] serial = { design.Properties.Settings.Default.FullVersionSerial.ToString() };
 
                 
                 try
                 {
-                    System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection("Server=203.0.113.10; Database=extractor;User ID=<db-user>;Password=<db-password>");
+                    System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection("Server=" + design.Properties.Settings.Default.LicenceServer + "; Database=extractor;User ID=<db-user>;Password=<db-password>");
                     conn.Open();
                     // The key is passed as a parameter. A row is returned only when that key
                     // exists and is marked approved.

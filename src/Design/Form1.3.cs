@@ -9,8 +9,6 @@ using System.Threading;
 using System.Text.RegularExpressions;
 using MySql.Data.MySqlClient;
 using LogicNP.CryptoLicensing;
-using AxAcroPDFLib;
-using WinWordControl;
 
 namespace design
 {

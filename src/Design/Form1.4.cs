@@ -756,9 +756,9 @@ namespace design
                     {
                         if (!reg)
                         {
-                            // Unregistered copies stop adding rows once dataGridViewX2 has more
+                            // Unregistered copies stop adding rows once dataGridViewX3 has more
                             // than 50 rows.
-                            if (dataGridViewX2.Rows.Count > 50)
+                            if (dataGridViewX3.Rows.Count > 50)
                             {
                                 break;
                             }

@@ -13,8 +13,6 @@ using System.Threading;
 using System.IO;
 using System.Runtime.InteropServices;
 using Microsoft.Win32;
-using AxAcroPDFLib;
-using WinWordControl;
 using System.Configuration.Install;
 using System.Net.Sockets;
 
@@ -293,7 +291,6 @@ namespace design
            }
         }
 
-        int enm = 0;
 
         private void buttonX35_Click(object sender, EventArgs e)
         {
@@ -314,7 +311,6 @@ namespace design
             }
 
         }
-        int bck6 = 0;
         private void backgroundWorker6_DoWork(object sender, DoWorkEventArgs e)
         {
             bck6 = 0;
@@ -453,12 +449,12 @@ namespace design
                 enm++;
                 string temail = vemails;
                 ///MxLookup
-                mxname = mailman.MxLookup(temail);                
+                string mxname = mailman.MxLookup(temail);
                 // An empty MX answer is stored as "Invalid". The "valid" save mode drops rows
                 // whose MX cell holds exactly this text.
                 if (string.IsNullOrEmpty(mxname)) mxname = "Invalid";
-                mx[mxcount] = mxname;
-                mxcount++;
+                // Each batch of four starts at a multiple of 4, so slot n is the address's own row.
+                lock (mx) { mx[mxcount - mxcount % 4 + n] = mxname; mxcount++; }
 
             }
             catch (Exception)
@@ -638,7 +634,6 @@ namespace design
         }
 
 
-        int bck7 = 0;
        
       
         private void buttonX39_Click(object sender, EventArgs e)

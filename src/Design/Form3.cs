@@ -49,7 +49,7 @@ namespace design
                 labelX5.Visible = true;
                 labelX5.Text = design.Properties.Settings.Default.Licen.ToString();
                 string str2 = design.Properties.Settings.Default.FullVersionSerial.ToString();
-                SqlConnection connection = new SqlConnection("Server=203.0.113.10; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
+                SqlConnection connection = new SqlConnection("Server=" + design.Properties.Settings.Default.LicenceServer + "; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
                 connection.Open();
                 SqlCommand selectCommand = new SqlCommand("select * from ext_customer where ext_lic_key=@key and key_approved='True'", connection);
                 selectCommand.Parameters.AddWithValue("@key", str2);
@@ -126,7 +126,8 @@ namespace design
                 }
                 else
                 {
-                    System.Diagnostics.Process.Start("http://boxxermail.example/extractorfreelicense.aspx");
+                    // A browser that cannot be started must not keep the licence panel hidden.
+                    try { System.Diagnostics.Process.Start("http://boxxermail.example/extractorfreelicense.aspx"); } catch (Exception) { }
                     this.panel1.Visible = true;
                 }
             }
@@ -139,7 +140,7 @@ namespace design
         {
             try
             {
-                SqlConnection connection = new SqlConnection("Server=203.0.113.10; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
+                SqlConnection connection = new SqlConnection("Server=" + design.Properties.Settings.Default.LicenceServer + "; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
                 string cmdText = "select * from extractorfreelicense where emailid=@email and status='E'";
                 SqlCommand command = new SqlCommand(cmdText, connection);
                 command.Parameters.AddWithValue("@email", this.txt_email.Text);
@@ -178,7 +179,7 @@ namespace design
                     else
                     {
                         string str = "";
-                        SqlConnection connection = new SqlConnection("Server=203.0.113.10; Database=extractor;User ID=boxxerextractor;Password= <db-password>");
+                        SqlConnection connection = new SqlConnection("Server=" + design.Properties.Settings.Default.LicenceServer + "; Database=extractor;User ID=boxxerextractor;Password= <db-password>");
                         SqlCommand command = new SqlCommand("select * from extractorfreelicense where emailid=@email and status='E'", connection);
                         command.Parameters.AddWithValue("@email", this.txt_email.Text);
                         connection.Open();
@@ -274,7 +275,7 @@ namespace design
             try
             {
                 string str = design.Properties.Settings.Default.FullVersionSerial.ToString();
-                SqlConnection connection = new SqlConnection("Server=203.0.113.10; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
+                SqlConnection connection = new SqlConnection("Server=" + design.Properties.Settings.Default.LicenceServer + "; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
                 connection.Open();
                 SqlCommand selectCommand = new SqlCommand("select * from ext_customer where ext_lic_key=@key and key_approved='True'", connection);
                 selectCommand.Parameters.AddWithValue("@key", str);
@@ -310,7 +311,7 @@ namespace design
                 }
                 else
                 {
-                    SqlConnection connection = new SqlConnection("Server=203.0.113.10; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
+                    SqlConnection connection = new SqlConnection("Server=" + design.Properties.Settings.Default.LicenceServer + "; Database=extractor;User ID=boxxerextractor;Password=<db-password>");
                     SqlCommand command = new SqlCommand("select * from extractorfreelicense where emailid=@email  and status='E'", connection);
                     command.Parameters.AddWithValue("@email", this.txt_email.Text);
                     connection.Open();
@@ -359,7 +360,7 @@ namespace design
                     else
                     {
                         string str = "";
-                        SqlConnection connection = new SqlConnection("Server=203.0.113.10; Database=extractor;User ID=boxxerextractor;Password= <db-password>");
+                        SqlConnection connection = new SqlConnection("Server=" + design.Properties.Settings.Default.LicenceServer + "; Database=extractor;User ID=boxxerextractor;Password= <db-password>");
                         SqlCommand command = new SqlCommand("select * from extractorfreelicense where emailid=@email and status='E'", connection);
                         command.Parameters.AddWithValue("@email", this.txt_email.Text);
                         connection.Open();

@@ -53,6 +53,16 @@ Partial Public Class frmDesign
             drNew.EndEdit()
             _f4Table.Rows.Add(drNew)
 
+            drNew = _f4Table.NewRow
+            drNew.BeginEdit()
+            drNew.Item("FType") = "BaseInfo"
+            drNew.Item("FRowIndex") = -1
+            drNew.Item("FColIndex") = -1
+            drNew.Item("FKey") = "FTransparency"
+            drNew.Item("FKeyCaption") = "透明度"
+            drNew.EndEdit()
+            _f4Table.Rows.Add(drNew)
+
 
             drNew = _f4Table.NewRow
             drNew.BeginEdit()

@@ -13,6 +13,8 @@ Partial Public Class frmDesign
         Dim FGuid As String = _currentPageRow.Item("FGuid")
         Dim canCommand As OleDbCommand
         Dim canread As OleDbDataReader
+        ' The page's stored background goes first; if it cannot be reached, the page still goes.
+        Try
         Dim canConnection As OleDbConnection = New OleDbConnection(_connection.ConnectionString)
         canCommand = New OleDbCommand("Select * From BackImage Where PageGuid=?")
         canCommand.Parameters.AddWithValue("@PageGuid", FGuid)
@@ -22,14 +24,18 @@ Partial Public Class frmDesign
         If canread.Read Then
             canread.Close()
             canCommand.CommandText = "Delete From BackImage Where PageGuid=?"
+            canCommand.ExecuteNonQuery()
         End If
         canCommand.Dispose()
         If canConnection.State <> ConnectionState.Closed Then
             canConnection.Close()
         End If
         canConnection.Dispose()
-        ' Row and column definitions of every control on this page are removed before the page row
-        ' itself.
+        Catch ex As Exception
+            AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
+        End Try
+        ' Every control on this page, with its row and column definitions, is removed before the
+        ' page row itself.
         Dim PRoWS() As DataRow = _dataSet.Tables("S_Controls").Select("S_Pages='" & FGuid & "'")
         For pidx As Integer = 0 To PRoWS.Length - 1
             Dim CntGuid As String = PRoWS(pidx).Item("FGuid")
@@ -41,6 +47,7 @@ Partial Public Class frmDesign
             For cidx As Integer = 0 To CRowS.Length - 1
                 CRowS(cidx).Delete()
             Next
+            PRoWS(pidx).Delete()
         Next
         _currentPageRow.Delete()
     End Sub
@@ -53,8 +60,8 @@ Partial Public Class frmDesign
             Dim pdoc As hjxPrinter.Document = New hjxPrinter.DocumentClass
             Dim pdDefault As hjxPrinter.Page
             Dim ddnmCopy As Integer = 1
-            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Rows.Count - 1
-                Dim rwCopy As DataRow = _dataSet.Tables("S_Pages").Rows(ddnmStart)
+            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select().Length - 1
+                Dim rwCopy As DataRow = _dataSet.Tables("S_Pages").Select()(ddnmStart)
                 ' ddnmCopy holds the 1-based position of the current page, matching the 1-based
                 ' Pages(ddnmStart + 1) used below. If no row matches, it stays 1.
                 If rwCopy.Item("FGuid") = _currentPageRow.Item("FGuid") Then
@@ -79,8 +86,8 @@ Partial Public Class frmDesign
             ' The results for every page are copied back into the S_Pages rows in the same order
             ' they were added.
             pdoc.PageSetting(ddnmCopy)
-            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Rows.Count - 1
-                Dim rwPage As DataRow = _dataSet.Tables("S_Pages").Rows(ddnmStart)
+            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select().Length - 1
+                Dim rwPage As DataRow = _dataSet.Tables("S_Pages").Select()(ddnmStart)
                 Dim pdPage As hjxPrinter.Page = pdoc.Pages(ddnmStart + 1)
                 ' The row changes are committed together at EndEdit.
                 rwPage.BeginEdit()
@@ -134,45 +141,45 @@ Partial Public Class frmDesign
                 Case "PageDel"
                     ' A document must keep at least one page, so a page always remains to show
                     ' after deletion.
-                    If _dataSet.Tables("S_Pages").Rows.Count <= 1 Then
+                    If _dataSet.Tables("S_Pages").Select().Length <= 1 Then
                         MsgBox("至少需要一页", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
                         Return
                     End If
                     ' When the current page is the last one, the index steps back by one so it
                     ' stays within the page count after deletion.
-                    If _currentPage = _dataSet.Tables("S_Pages").Rows.Count - 1 Then
+                    If _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1 Then
                         DeletePage()
                         _currentPage -= 1
                     Else
                         DeletePage()
                     End If
-                    Strguid = _dataSet.Tables("S_Pages").Rows(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageF"
                     If _currentPage = 0 Then Exit Sub
                     ' BindTables runs while _currentPage still refers to the page being left.
                     BindTables()
                     _currentPage = 0
-                    Strguid = _dataSet.Tables("S_Pages").Rows(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageP"
                     If _currentPage <= 0 Then Exit Sub
                     BindTables()
                     _currentPage -= 1
-                    Strguid = _dataSet.Tables("S_Pages").Rows(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageN"
-                    If _currentPage >= _dataSet.Tables("S_Pages").Rows.Count - 1 Then Exit Sub
+                    If _currentPage >= _dataSet.Tables("S_Pages").Select().Length - 1 Then Exit Sub
                     BindTables()
                     _currentPage += 1
-                    Strguid = _dataSet.Tables("S_Pages").Rows(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
                     '绑定数据
                     LoadPageBackground(Strguid)
                 Case "PageL"
-                    If _currentPage = _dataSet.Tables("S_Pages").Rows.Count - 1 Then Exit Sub
+                    If _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1 Then Exit Sub
                     BindTables()
-                    _currentPage = _dataSet.Tables("S_Pages").Rows.Count - 1
-                    Strguid = _dataSet.Tables("S_Pages").Rows(_currentPage).Item("FGuid")
+                    _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1
+                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageAdd"
                     ' BindTables runs before the new page is added, while the current page is

@@ -142,7 +142,7 @@ Partial Public Class frmDesign
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ApplyPropertyValue(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ApplyPropertyValue(ByVal sender As Object, ByVal e As System.EventArgs) Handles F4TextBox.TextChanged
         Dim tmpVariable, tmpCount As Integer
         Dim tmpResult As Single
         Dim tmpField As Table
@@ -295,7 +295,7 @@ Partial Public Class frmDesign
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnShapeMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnShapeMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctBack.MouseDown
         Try
             ' Runs before the button check, so a right-click also resets tables and hides the
             ' labels.
@@ -317,7 +317,7 @@ Partial Public Class frmDesign
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnShapeMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnShapeMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctBack.MouseMove
         Dim OutPuth, OutPutw, tmpX, tmpY As Integer
         Dim EndPoint As System.Drawing.Point
         Try
@@ -367,7 +367,7 @@ Partial Public Class frmDesign
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnShapeMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnShapeMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctBack.MouseUp
 
         If _isDragging Then
             InitializeTables()
@@ -407,7 +407,7 @@ Partial Public Class frmDesign
 
     End Sub
 
-    Private Sub ShowActiveControlProperties(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowActiveControlProperties(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tables.DoubleClick
         With Tables.ActiveControl
             ' Tag is read as a keyed table with a "ControlType" entry, the same as in
             ' ApplyPropertyValue.

@@ -11,7 +11,7 @@ Partial Public Class frmDesign
     ''' top-middle, top-right, middle-left, middle-right, bottom-left, bottom-middle, bottom-right,
     ''' matching the positions set in PositionResizeHandles.
     ''' </summary>
-    Private Sub DragShapeLabel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub DragShapeLabel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles aLabels.MouseMove
         Dim hs As New Label, hC As Point, hSz As Size, hI As Point
         If IsEditing Then
             hs = CType(sender, System.Windows.Forms.Label)
@@ -371,7 +371,7 @@ Partial Public Class frmDesign
         End Try
 
     End Sub
-    Private Sub ResizePanelToFit(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ResizePanelToFit(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel2.Resize
         ' The panel fills Panel2 less Label1's size and a 4-pixel margin. With Panel2 at 800x600
         ' and Label1 at 20x20, the panel becomes 776x576.
         Me.pnlBack.Size = New Size(Me.Panel2.Width - Me.Label1.Width - 4, Me.Panel2.Height - Me.Label1.Height - 4)

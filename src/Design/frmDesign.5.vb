@@ -56,7 +56,7 @@ Partial Public Class frmDesign
     ''' Buttons are matched by Tag. Clicking a pushed button releases it and clears the pending
     ''' element type. Every other button is released, so at most one type is pending.
     ''' </summary>
-    Private Sub OnToolBarButtonClick2(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs)
+    Private Sub OnToolBarButtonClick2(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbControl.ButtonClick
         Dim i As Integer
         Dim buttonKey As String
         Dim otherKey As String
@@ -203,7 +203,7 @@ Partial Public Class frmDesign
             Dim labelsInfo As System.Collections.Hashtable
 
             NewTable = New Table
-            NewTable.ID = BillLayoutSerializer.GuidFactory.NewGuid
+            NewTable.ID = BillLayoutSerializer.GuidGenerator.NewGuid
 
             Select Case _pendingButton.Tag
                 Case "Table"   '分录
@@ -271,12 +271,12 @@ Partial Public Class frmDesign
             fieldInfo = BillLayoutSerializer.AddClassField(_connection, _dataSet, NewTable.TableID, NewTable.TableName, NewTable.TableCaption)
 
             newRow = New TableRow
-            newRow.ID = BillLayoutSerializer.GuidFactory.NewGuid
+            newRow.ID = BillLayoutSerializer.GuidGenerator.NewGuid
             newRow.Height = -1
             NewTable.TableRows.Add(newRow)
 
             newCol = New TableCol
-            newCol.ID = BillLayoutSerializer.GuidFactory.NewGuid
+            newCol.ID = BillLayoutSerializer.GuidGenerator.NewGuid
             newCol.Width = -1
             NewTable.TableCols.Add(newCol)
 
@@ -382,7 +382,7 @@ Partial Public Class frmDesign
     ''' Only one modifier is recorded. When several are held, the priority is Shift, then Alt, then
     ''' Ctrl.
     ''' </summary>
-    Private Sub UpdateModifierKeys(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub UpdateModifierKeys(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown, Me.KeyUp
         If e.Shift Then
             _modifierKeys = EnumShiftCtrlAlt.Shift
         ElseIf e.Alt Then

@@ -109,6 +109,8 @@ Partial Public Class frmDesign
                 End If
             Else
                 mDataSet.Dispose()
+                ' If the stored background cannot be read, the page is drawn on a blank one.
+                Try
                 mConnect = New OleDbConnection(_connection.ConnectionString)
                 ' OLE DB binds "?" by position, not by the parameter name, so the order of added
                 ' parameters is what counts.
@@ -166,6 +168,9 @@ Partial Public Class frmDesign
                         End If
                     End If
                 End If
+                Catch ex As Exception
+                    AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
+                End Try
             End If
             If Not mDataReader Is Nothing Then mDataReader.Close()
             If Not mConnect Is Nothing Then mConnect.Close()
@@ -193,7 +198,7 @@ DrawPage:
         mRow = _dataSet.Tables("S_Pages").NewRow
         With mRow
             .BeginEdit()
-            mHotKey = BillLayoutSerializer.GuidFactory.NewGuid
+            mHotKey = BillLayoutSerializer.GuidGenerator.NewGuid
             .Item("FGuid") = mHotKey
             ' Page numbers come from the MaxIndex counter in S_Ini, not from the row count. A
             ' stored 3 gives page 4, captioned "第4页", and 4 is written back.
@@ -211,7 +216,7 @@ DrawPage:
         End With
         _dataSet.Tables("S_Pages").Rows.Add(mRow)
         ' This is the zero-based index of the row just added.
-        _currentPage = _dataSet.Tables("S_Pages").Rows.Count - 1
+        _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1
         Call LoadPageBackground(mHotKey)
     End Sub
     ''' <summary>
@@ -256,7 +261,7 @@ DrawPage:
                 mDtRow = mDataTable.NewRow
                 With mDtRow
                     .BeginEdit()
-                    mFGuid = BillLayoutSerializer.GuidFactory.NewGuid
+                    mFGuid = BillLayoutSerializer.GuidGenerator.NewGuid
                     .Item("FGuid") = mFGuid
                     .Item("FCode") = A_0
                     mBuf = Split(A_0, "_")
@@ -292,7 +297,7 @@ DrawPage:
     ''' <summary>
     ''' A_0 must be a Table, because it is assigned to one directly.
     ''' </summary>
-    Private Sub HandleControlClick(ByVal A_0 As System.Object, ByVal A_1 As System.EventArgs)
+    Private Sub HandleControlClick(ByVal A_0 As System.Object, ByVal A_1 As System.EventArgs) Handles Tables.Click
         Dim mCtl As Control
         Dim bo As Boolean
         Dim mTable As Table

@@ -6,7 +6,7 @@ Partial Public Class frmDesign
     ''' Shows the editor that fits the selected property: a yes/no or choice list, a font or format
     ''' list, or a button that opens a dialog.
     ''' </summary>
-    Private Sub ShowCellEditor(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowCellEditor(ByVal sender As Object, ByVal e As System.EventArgs) Handles F4Grid.CurrentCellChanged
         Try
             Dim dr() As DataRow
             Dim fm As EnumFormat
@@ -153,7 +153,7 @@ Partial Public Class frmDesign
         End Try
     End Sub
 
-    Private Sub EditTableLayout(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EditTableLayout(ByVal sender As Object, ByVal e As System.EventArgs) Handles F4Button.Click
         Try
             Dim nRowIndex As Integer = F4Grid.CurrentRowIndex
             Select Case CStr(F4Grid.Item(nRowIndex, 0))
@@ -174,6 +174,7 @@ Partial Public Class frmDesign
                     rowColForm = Nothing
                     ' Redraws the table so it shows the rows or columns the dialog changed.
                     Tables.ActiveControl.Refresh()
+                    SaveTableSettings(Tables.ActiveControl)
                 Case "行数"
                     Dim rowColForm As frmRowCol = New frmRowCol
                     rowColForm.ds = _dataSet
@@ -186,6 +187,7 @@ Partial Public Class frmDesign
                     rowColForm.Dispose()
                     rowColForm = Nothing
                     Tables.ActiveControl.Refresh()
+                    SaveTableSettings(Tables.ActiveControl)
                 Case "字段名"
                     Dim table As BillControls.Table = Tables.ActiveControl
                     Dim controlTag As Hashtable = CType(Tables.ActiveControl.Tag, Hashtable)
@@ -246,7 +248,7 @@ Partial Public Class frmDesign
         _isDirty = True
     End Sub
 
-    Private Sub HideEditors(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HideEditors(ByVal sender As Object, ByVal e As System.EventArgs) Handles F4Grid.Scroll
         F4ComboBox.Visible = False
         Me.F4Button.Visible = False
     End Sub
@@ -254,12 +256,12 @@ Partial Public Class frmDesign
     ''' <summary>
     ''' Swallows every key but still marks the layout as changed.
     ''' </summary>
-    Private Sub SuppressKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SuppressKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles F4ComboBox.KeyPress
         _isDirty = True
         e.Handled = True
     End Sub
 
-    Private Sub FilterKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub FilterKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles F4TextBox.KeyPress
         _isDirty = True
         Try
             Dim nRowIndex As Integer = F4Grid.CurrentRowIndex

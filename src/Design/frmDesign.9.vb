@@ -15,7 +15,7 @@ Partial Public Class frmDesign
         End Try
     End Sub
 
-    Private Sub ApplyCellFormat(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ApplyCellFormat(ByVal sender As Object, ByVal e As EventArgs) Handles F4ComboBox.SelectedIndexChanged
         Dim i As Integer
         Dim objTable As BillControls.Table
         Dim tmpFormat As String
@@ -131,20 +131,20 @@ Partial Public Class frmDesign
     ''' This is the only place that turns on _ignoreKeys, which ApplyCellFormat needs before it
     ''' changes anything.
     ''' </summary>
-    Private Sub MarkChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MarkChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles F4ComboBox.DropDown
         _ignoreKeys = True
         _isDirty = True
     End Sub
-    Private Sub OnToolBarButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs)
+    Private Sub OnToolBarButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbTool.ButtonClick
         ExecuteCommand(CStr(e.Button.Tag))
     End Sub
-    Private Sub OnMenuItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnMenuItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemA_D.Click
         Dim intTemp As Integer
         Dim objMenuItem As CommonClass.RichMenuItem = sender
         Dim strName As String = objMenuItem.Name
 
         Select Case strName
-            Case "TextBox", "ColsBox", "RowsBox", "Table", "ImageBox"
+            Case "TextBox", "ColsBox", "RowsBox", "Table", "ImageBox", "CheckBox", "PayPassword"
                 For intTemp = 0 To tbControl.Buttons.Count - 1
                     ' Runs every toolbar button whose Tag equals the menu name, so a menu item
                     ' behaves the same as its toolbar button.

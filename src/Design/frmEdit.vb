@@ -44,7 +44,7 @@ Friend Class frmEdit
                 ' There is only one undo level: the previous snapshot is dropped and replaced with
                 ' the picture as it was before this rotation.
                 TempImage = New Bitmap(.Image)
-                .Image = EditImagefun.Rotate(.Image, Degree)
+                .Image = EditImagefun.RotateImage(.Image, Degree)
                 .Size = .Image.Size
                 Call ShowMsg()
             End With
@@ -53,7 +53,7 @@ Friend Class frmEdit
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information, main.msgTitle)
+            MsgBox(ex.Message, MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
         End Try
     End Sub
 
@@ -164,17 +164,17 @@ Friend Class frmEdit
                     Case ".png"
                         tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Png)
                     Case Else
-                        MsgBox("不支持保存的图片格式!", MsgBoxStyle.Information, main.msgTitle)
+                        MsgBox("不支持保存的图片格式!", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
                 End Select
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information, main.msgTitle)
+            MsgBox(ex.Message, MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
         End Try
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         ' A separate copy is returned, independent of pcb.Image.
-        EditImagefun.rtnImage = New Bitmap(pcb.Image)
+        EditImagefun.CachedImage = New Bitmap(pcb.Image)
         Me.DialogResult = DialogResult.OK
     End Sub
 
@@ -320,4 +320,15 @@ Friend Class frmEdit
 #End Region
 
 End Class
+
+''' <summary>
+''' The side frmEdit cuts from.
+''' </summary>
+Friend Enum CutDirections
+    None
+    Top
+    Bottom
+    Left
+    Right
+End Enum
 End Namespace

@@ -1,0 +1,152 @@
+// Stand-in for DevComponents.DotNetBar (commercial WinForms control suite, not served by any
+// registry): the forms and controls that Form2, Form3, Form5 and the small forms use, as plain
+// Windows Forms controls with only the members the extractor calls. The ribbon window's own types
+// are in DotNetBar.Ribbon.cs.
+namespace DevComponents.DotNetBar
+{
+    using System.Drawing;
+    using System.Text.RegularExpressions;
+    using System.Windows.Forms;
+    using DevComponents.DotNetBar.Rendering;
+
+    public class Office2007Form : Form
+    {
+        public bool EnableGlass { get; set; }
+    }
+
+    public class Office2007RibbonForm : Form
+    {
+    }
+
+    public enum eButtonColor
+    {
+        OrangeWithBackground
+    }
+
+    /// <summary>A button that, with AutoExpandOnClick, drops down its SubItems when clicked.</summary>
+    public class ButtonX : Button
+    {
+        private readonly ContextMenuStrip menu = new ContextMenuStrip();
+
+        public bool AutoExpandOnClick { get; set; }
+
+        public eButtonColor ColorTable { get; set; }
+
+        public ToolStripItemCollection SubItems
+        {
+            get { return this.menu.Items; }
+        }
+
+        protected override void OnClick(System.EventArgs e)
+        {
+            base.OnClick(e);
+            if (this.AutoExpandOnClick && this.menu.Items.Count > 0 && this.IsHandleCreated)
+            {
+                this.menu.Show(this, new Point(0, this.Height));
+            }
+        }
+    }
+
+    /// <summary>A menu item of a ButtonX or of the ribbon's menus.</summary>
+    public class ButtonItem : ToolStripMenuItem
+    {
+        public bool AutoExpandOnClick { get; set; }
+
+        public int ImagePaddingHorizontal { get; set; }
+    }
+
+    /// <summary>A label whose text may hold markup such as &lt;b&gt;; the tags are dropped.</summary>
+    public class LabelX : Label
+    {
+        public override string Text
+        {
+            get { return base.Text; }
+            set { base.Text = MessageBoxEx.Plain(value); }
+        }
+    }
+
+    /// <summary>Message box whose texts may hold markup such as &lt;b&gt;; the tags are dropped.</summary>
+    public static class MessageBoxEx
+    {
+        internal static string Plain(string text)
+        {
+            return Regex.Replace(text ?? "", "</?(b|i|u|br|font[^>]*)/?>", "");
+        }
+
+        public static DialogResult Show(string text)
+        {
+            return MessageBox.Show(Plain(text));
+        }
+
+        public static DialogResult Show(string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon)
+        {
+            return MessageBox.Show(Plain(text), caption, buttons, icon);
+        }
+
+        public static DialogResult Show(IWin32Window owner, string text)
+        {
+            return MessageBox.Show(owner, Plain(text));
+        }
+
+        public static DialogResult Show(IWin32Window owner, string text, string caption)
+        {
+            return MessageBox.Show(owner, Plain(text), caption);
+        }
+
+        public static DialogResult Show(IWin32Window owner, string text, string caption, MessageBoxButtons buttons)
+        {
+            return MessageBox.Show(owner, Plain(text), caption, buttons);
+        }
+
+        public static DialogResult Show(IWin32Window owner, string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon)
+        {
+            return MessageBox.Show(owner, Plain(text), caption, buttons, icon);
+        }
+    }
+
+    /// <summary>Applies an Office 2007 colour scheme: here the form's background colour.</summary>
+    public static class RibbonPredefinedColorSchemes
+    {
+        public static void ChangeOffice2007ColorTable(Control form, eOffice2007ColorScheme scheme)
+        {
+            if (scheme == eOffice2007ColorScheme.Blue)
+            {
+                form.BackColor = Color.FromArgb(191, 219, 255);
+            }
+        }
+    }
+}
+
+namespace DevComponents.DotNetBar.Rendering
+{
+    public enum eOffice2007ColorScheme
+    {
+        Blue
+    }
+}
+
+namespace DevComponents.DotNetBar.Controls
+{
+    using System.Windows.Forms;
+
+    public class TextBoxX : TextBox
+    {
+        private readonly BorderSettings border = new BorderSettings();
+
+        public BorderSettings Border
+        {
+            get { return this.border; }
+        }
+    }
+
+    /// <summary>The border style of a TextBoxX, named by its style class.</summary>
+    public class BorderSettings
+    {
+        public string Class { get; set; }
+    }
+
+    public class CheckBoxX : CheckBox
+    {
+        public object CheckValue { get; set; }
+    }
+}

@@ -1,0 +1,374 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' The designer's jobs, each driven through frmDesign as Sub Main starts it: toolbar and menu
+''' clicks, mouse drags on the page and the property grid; modal windows are answered in turn.
+''' </summary>
+<Collection("WinForms")>
+Public Class DesignerTests
+    Implements IDisposable
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+    Private ReadOnly dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+    Private ReadOnly answers As New Queue(Of Action(Of Form))
+    Private WithEvents timer As New Timer With {.Interval = 50, .Enabled = True}
+    Private frm As Design.frmDesign
+
+    ' Each modal window, each time it is shown, gets the next answer; one not expected is cancelled.
+    Private ReadOnly answered As New List(Of Form)
+    Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+        answered.RemoveAll(Function(f) Not f.Visible)
+        For Each f As Form In Application.OpenForms
+            If f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f) Then
+                answered.Add(f)
+                If answers.Count > 0 Then answers.Dequeue()(f) Else f.DialogResult = DialogResult.Cancel
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Private Sub Reply(ByVal ParamArray results() As DialogResult)
+        For Each r As DialogResult In results
+            answers.Enqueue(Sub(f) f.DialogResult = r)
+        Next
+    End Sub
+
+    Private Sub PickFile(ByVal dialog As FileDialog, ByVal name As String)
+        answers.Enqueue(
+            Sub(f)
+                CType(Field(dialog, "fileNameComboBox"), ComboBox).Text = Path.Combine(dir, name)
+                CType(Field(dialog, "openSaveButton"), Button).PerformClick()
+            End Sub)
+    End Sub
+
+    ' A field by name; a WithEvents field is stored as _name.
+    Private Shared Function Field(ByVal o As Object, ByVal name As String) As Object
+        Dim t As Type = o.GetType()
+        While t.GetField(name, Flags) Is Nothing AndAlso t.GetField("_" & name, Flags) Is Nothing
+            t = t.BaseType
+        End While
+        Return If(t.GetField(name, Flags), t.GetField("_" & name, Flags)).GetValue(o)
+    End Function
+
+    Private Shared Sub Raise(ByVal o As Object, ByVal name As String, ByVal e As EventArgs)
+        Dim t As Type = o.GetType()
+        While t.GetMethod(name, Flags, Nothing, New Type() {e.GetType()}, Nothing) Is Nothing
+            t = t.BaseType
+        End While
+        t.GetMethod(name, Flags, Nothing, New Type() {e.GetType()}, Nothing).Invoke(o, New Object() {e})
+    End Sub
+
+    ' The designer as Sub Main starts it, on a copy of the blank template (or on file).
+    Private Sub Start(Optional ByVal file As String = Nothing)
+        If file Is Nothing Then
+            file = Path.Combine(dir, "start.Bill")
+            IO.File.Copy(Path.Combine(CommonClass.PublicInfo.MainPath, "ini", "ini.bil"), file)
+        End If
+        Design.DesignBill.StatusMessagePanel = New StatusBarPanel
+        frm = New Design.frmDesign
+        frm.FileName = file
+        frm.StartPosition = FormStartPosition.Manual
+        frm.WindowState = FormWindowState.Normal
+        frm.Show()
+    End Sub
+
+    Private Sub Tool(ByVal tag As String)
+        For Each bar As ToolBar In New ToolBar() {frm.tbTool, frm.tbControl}
+            For Each b As ToolBarButton In bar.Buttons
+                If CStr(b.Tag) = tag Then Raise(bar, "OnButtonClick", New ToolBarButtonClickEventArgs(b))
+            Next
+        Next
+    End Sub
+
+    Private Sub Menu(ByVal key As String)
+        CType(Field(frm, "MenuItemA_D"), CommonClass.MenuItemArray)(key).PerformClick()
+    End Sub
+
+    ' A left-button press at a, move to b and release, with the pointer where the handlers look.
+    Private Shared Sub Drag(ByVal c As Control, ByVal a As Point, ByVal b As Point)
+        Cursor.Position = c.PointToScreen(a)
+        Raise(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, a.X, a.Y, 0))
+        Cursor.Position = c.PointToScreen(b)
+        Raise(c, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, b.X, b.Y, 0))
+        Raise(c, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, b.X, b.Y, 0))
+    End Sub
+
+    ' Adds an element of the given kind by its toolbar button or menu item and a drag on the page.
+    Private Function AddElement(ByVal kind As String, ByVal bounds As Rectangle, Optional ByVal byMenu As Boolean = False) As BillControls.Table
+        If byMenu Then Menu(kind) Else Tool(kind)
+        Drag(frm.pctBack, bounds.Location, New Point(bounds.Right, bounds.Bottom))
+        Return Tables(Tables.Count)
+    End Function
+
+    Private ReadOnly Property Tables() As BillControls.TableArray
+        Get
+            Return CType(Field(frm, "Tables"), BillControls.TableArray)
+        End Get
+    End Property
+
+    Private ReadOnly Property Data() As DataSet
+        Get
+            Return CType(Field(frm, "_dataSet"), DataSet)
+        End Get
+    End Property
+
+    Private Shared Function Query(ByVal file As String, ByVal sql As String) As DataTable
+        Return New CommonClass.Connection(file).ExecuteQuerys(sql).Tables(0)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+        For Each f As Form In New ArrayList(Application.OpenForms)
+            f.Dispose()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub NewBillCopiesTheTemplateAndOpensItWithOnePage()
+        Start()
+        PickFile(frm.NewFileDialog, "new.Bill")
+        Tool("New")
+        Assert.Equal(Path.Combine(dir, "new.Bill"), frm.FileName)
+        Assert.EndsWith("new.Bill", frm.Text)
+        Assert.Equal(1, Data.Tables("S_Pages").Rows.Count)
+        Assert.Equal(New Size(794, 1123), frm.pctBack.Size)
+    End Sub
+
+    <Fact>
+    Public Sub EachElementIsAddedByToolbarAndByMenu()
+        Start()
+        Dim kinds() As String = {"TextBox", "ColsBox", "RowsBox", "Table", "CheckBox", "PayPassword"}
+        For i As Integer = 0 To kinds.Length - 1
+            For Each byMenu As Boolean In New Boolean() {False, True}
+                Dim t As BillControls.Table = AddElement(kinds(i), New Rectangle(20 + 60 * i, If(byMenu, 120, 20), 50, 40), byMenu)
+                Assert.Equal(kinds(i), CType(t.Tag, Hashtable)("ControlType"))
+                Assert.Equal(New Rectangle(20 + 60 * i, If(byMenu, 120, 20), 50, 40), t.Bounds)
+            Next
+        Next
+        Assert.Equal(12, Tables.Count)
+        ' Entry tables are a class of their own; every other kind goes to the header.
+        Dim codes As New List(Of String)
+        For Each r As DataRow In Data.Tables("S_Class").Rows
+            codes.Add(CStr(r("FCode")))
+        Next
+        Assert.Equal(New String() {"Bill_start_Header", "Bill_start_Entry_1", "Bill_start_Entry_2"}, codes)
+    End Sub
+
+    ' Selects the tables a drag over the empty page corner to corner covers.
+    Private Sub SelectAround(ByVal area As Rectangle)
+        Drag(frm.pctBack, area.Location, New Point(area.Right, area.Bottom))
+    End Sub
+
+    ' Makes the F4 row with this caption current, as a click on it does.
+    Private Sub F4Row(ByVal caption As String)
+        Dim view As DataView = CType(frm.F4Grid.DataSource, DataView)
+        For i As Integer = 0 To view.Count - 1
+            If CStr(view(i)("FKeyCaption")) = caption Then frm.F4Grid.CurrentCell = New DataGridCell(i, 1)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ElementsAreSelectedMovedTogetherAndResizedByAHandle()
+        Start()
+        Dim a As BillControls.Table = AddElement("TextBox", New Rectangle(20, 20, 50, 30))
+        Dim b As BillControls.Table = AddElement("TextBox", New Rectangle(100, 20, 50, 30))
+        SelectAround(New Rectangle(10, 10, 150, 50))
+        Assert.Equal(2, CType(Field(frm, "_tableList"), Collection).Count)
+        Drag(a, New Point(5, 5), New Point(15, 25))
+        Assert.Equal(New Point(30, 40), a.Location)
+        Assert.Equal(New Point(110, 40), b.Location)
+        Dim corner As Label = CType(CType(b.Tag, Hashtable)("Labels"), BillControls.Labels)(7)
+        Drag(corner, Point.Empty, corner.PointToClient(frm.pctBack.PointToScreen(New Point(190, 100))))
+        Assert.Equal(New Rectangle(110, 40, 80, 60), b.Bounds)
+    End Sub
+
+    <Fact>
+    Public Sub AlignSizeAndSpacingFollowTheActiveElement()
+        Start()
+        Dim a As BillControls.Table = AddElement("TextBox", New Rectangle(20, 20, 40, 30))
+        Dim b As BillControls.Table = AddElement("TextBox", New Rectangle(100, 50, 60, 20))
+        Dim c As BillControls.Table = AddElement("TextBox", New Rectangle(200, 80, 20, 40))
+        SelectAround(New Rectangle(10, 10, 230, 120))
+        Tool("AlignTop")
+        Assert.Equal({80, 80, 80}, {a.Top, b.Top, c.Top})
+        Menu("SameWidth")
+        Assert.Equal({20, 20, 20}, {a.Width, b.Width, c.Width})
+        Tool("HSpaceSame")
+        Assert.Equal({20, 110, 200}, {a.Left, b.Left, c.Left})
+        Menu("HSpaceRemove")
+        Assert.Equal({20, 40, 60}, {a.Left, b.Left, c.Left})
+        Tool("AlignMiddle")
+        Assert.Equal({85, 90, 80}, {a.Top, b.Top, c.Top})
+    End Sub
+
+    <Fact>
+    Public Sub PropertyGridEditsTheSelectedElement()
+        Start()
+        Dim t As BillControls.Table = AddElement("TextBox", New Rectangle(20, 20, 50, 30))
+        F4Row("左")
+        Dim box As TextBox = CType(Field(frm, "F4TextBox"), TextBox)
+        Raise(box, "OnKeyPress", New KeyPressEventArgs("3"c))
+        box.Text = "3"
+        Assert.Equal(113, t.Left)
+        F4Row("透明度")
+        Raise(box, "OnKeyPress", New KeyPressEventArgs("8"c))
+        box.Text = "80"
+        Assert.Equal(80, t.Transparency)
+        F4Row("粗体")
+        Dim combo As ComboBox = CType(Field(frm, "F4ComboBox"), ComboBox)
+        Assert.True(combo.Visible)
+        Raise(combo, "OnDropDown", EventArgs.Empty)
+        combo.SelectedIndex = 0
+        Assert.True(t.TableCols(1).FontBold)
+    End Sub
+
+    <Fact>
+    Public Sub RowColumnDialogAddsAColumnWithItsOwnField()
+        Start()
+        Dim t As BillControls.Table = AddElement("Table", New Rectangle(20, 20, 200, 60))
+        F4Row("列数")
+        answers.Enqueue(
+            Sub(f)
+                Dim dialog As Design.frmRowCol = CType(f, Design.frmRowCol)
+                dialog.btnAdd.PerformClick()
+                dialog.Grid.Rows(0).Cells(1).Value = "2"
+                dialog.btnOk.PerformClick()
+            End Sub)
+        CType(Field(frm, "F4Button"), Button).PerformClick()
+        Assert.Equal(2, t.TableCols.Count)
+        Assert.Equal(76, t.TableCols(1).Width)
+        Assert.Equal(-1, t.TableCols(2).Width)
+        Assert.Equal(1, Data.Tables("S_ClassField").Select("FGuid='" & t.TableCols(2).FieldID & "'").Length)
+        F4Row("列数")
+        Assert.Equal("2", CStr(frm.F4Grid(frm.F4Grid.CurrentRowIndex, 1)))
+    End Sub
+
+    <Fact>
+    Public Sub SavedBillOpensWithItsPagesAndElements()
+        Start()
+        Dim t As BillControls.Table = AddElement("ColsBox", New Rectangle(30, 40, 120, 25))
+        Tool("PageAdd")
+        AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Dim file As String = frm.FileName
+        frm.Close()
+        Start(Path.Combine(dir, "other.Bill"))
+        PickFile(frm.ofdOpenFile, "start.Bill")
+        Tool("Open")
+        Assert.Equal(file, frm.FileName)
+        Assert.Equal(1, Tables.Count)
+        Dim loaded As BillControls.Table = Tables(1)
+        Assert.Equal(New Rectangle(30, 40, 120, 25), loaded.Bounds)
+        Assert.Equal(Color.SeaGreen.ToArgb(), loaded.BackColor.ToArgb())
+        Assert.Equal(t.TableRows(1).FieldCaption, loaded.TableRows(1).FieldCaption)
+        Tool("PageN")
+        Assert.Equal(New Rectangle(10, 10, 40, 20), Tables(1).Bounds)
+    End Sub
+
+    <Fact>
+    Public Sub PagesAreAddedNavigatedAndDeleted()
+        Start()
+        Tool("PageAdd")
+        Menu("PageAdd")
+        AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Tool("PageF")
+        Assert.Equal(0, Tables.Count)
+        Menu("PageL")
+        Assert.Equal(1, Tables.Count)
+        Tool("PageP")
+        Menu("PageDel")
+        Tool("PageDel")
+        Assert.Equal(1, Tables.Count)
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Assert.Equal(1, Query(frm.FileName, "Select * From S_Pages").Rows.Count)
+        Assert.Equal(1, Query(frm.FileName, "Select * From S_Controls").Rows.Count)
+        Reply(DialogResult.OK)
+        Tool("PageDel")
+        Assert.Equal(1, Data.Tables("S_Pages").Select().Length)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsAndXmlExportWriteNewFiles()
+        Start()
+        AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        PickFile(frm.NewFileDialog, "copy.Bill")
+        Tool("SaveAs")
+        Assert.Equal(Path.Combine(dir, "copy.Bill"), frm.FileName)
+        Assert.EndsWith("copy.Bill", frm.Text)
+        Assert.Equal(1, Query(frm.FileName, "Select * From S_Controls").Rows.Count)
+        PickFile(frm.NewFileDialog, "copy.xml")
+        Menu("SaveXml")
+        Dim xml As New DataSet
+        xml.ReadXml(Path.Combine(dir, "copy.xml"))
+        Assert.Equal(1, xml.Tables("S_Controls").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub PublishMakesTheDataTablesAndTheBillDefinition()
+        Start()
+        AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        AddElement("Table", New Rectangle(10, 60, 200, 60))
+        Reply(DialogResult.OK)
+        Tool("Issuance")
+        Dim def As DataRow = Query(frm.FileName, "Select * From C_BillDef").Rows(0)
+        Assert.Equal("Bill_start_Header", def("FHeadTable"))
+        Assert.Equal("Bill_start_Entry_1", def("FEntryTables"))
+        Assert.Equal(5, Query(frm.FileName, "Select * From C_Bill_start_Header").Columns.Count)
+        Assert.Equal("ziduan1", Query(frm.FileName, "Select * From C_Bill_start_Header").Columns(4).ColumnName)
+        Assert.Equal(1, Query(frm.FileName, "Select * From T_Ini Where FKeyName='Issuance'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub PageSetupTurnsThePage()
+        Start()
+        answers.Enqueue(
+            Sub(f)
+                For Each c As Control In f.Controls
+                    If TypeOf c Is PropertyGrid Then CType(c, PropertyGrid).SelectedObject.Orientation = 2
+                Next
+                f.DialogResult = DialogResult.OK
+            End Sub)
+        Tool("PageSet")
+        Assert.Equal(2, CInt(Data.Tables("S_Pages").Rows(0)("FOrientation")))
+        Assert.Equal(New Size(1123, 794), frm.pctBack.Size)
+    End Sub
+
+    <Fact>
+    Public Sub ViewMenuHidesAndShowsTheBars()
+        Start()
+        Menu("ToolBar")
+        Menu("ControlBar")
+        Menu("F4")
+        Assert.False(frm.tbTool.Visible Or frm.tbControl.Visible Or frm.F4Panel.Visible)
+        Menu("F4")
+        Assert.True(frm.F4Panel.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingAsksToSaveAndCancelKeepsTheDesignerOpen()
+        Start()
+        AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        Reply(DialogResult.Cancel)
+        Tool("Exit")
+        Assert.False(frm.IsDisposed)
+        Reply(DialogResult.Yes)
+        Menu("Exit")
+        Assert.True(frm.IsDisposed)
+        Assert.Equal(1, Query(frm.FileName, "Select * From S_Controls").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ReleasedModifierKeyLetsElementsBeDraggedAgain()
+        Start()
+        Dim t As BillControls.Table = AddElement("TextBox", New Rectangle(20, 20, 50, 30))
+        Raise(frm, "OnKeyDown", New KeyEventArgs(Keys.ControlKey Or Keys.Control))
+        Raise(frm, "OnKeyUp", New KeyEventArgs(Keys.ControlKey))
+        Drag(t, New Point(5, 5), New Point(15, 15))
+        Assert.Equal(New Point(30, 30), t.Location)
+    End Sub
+End Class
