@@ -48,9 +48,10 @@ Namespace Design
             Next
 
             If bFound Then
-                Dim cmd As New OleDbDataAdapter("Select * From C_PayPassword", New OleDbConnection(_connection.ConnectionString))
+                Dim cmd As OleDbDataAdapter
                 Dim dt As New DataTable
                 Try
+                    cmd = New OleDbDataAdapter("Select * From C_PayPassword", New OleDbConnection(_connection.ConnectionString))
                     cmd.Fill(dt)
                     ' A failed query also returns False, so the field counts as unconfigured.
                     If dt.Rows.Count >= 6 Then  '第五个为部门ID,第六个预算指标
@@ -59,7 +60,7 @@ Namespace Design
                         Return False
                     End If
                 Catch
-                    cmd.Dispose()
+                    If Not cmd Is Nothing Then cmd.Dispose()
                     Return False
                 End Try
             End If
@@ -68,7 +69,7 @@ Namespace Design
             Return True
         End Function
 
-        Private Sub SyncRulerPositions(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.KeyUp
+        Private Sub SyncRulerPositions(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.KeyUp, pnlBack.Scroll
             Try
                 ' Aligns each ruler with the picture's offset inside the panel, e.g. panel Top 30
                 ' plus picture Top 10 puts the ruler at 40.
@@ -78,7 +79,7 @@ Namespace Design
             End Try
         End Sub
 
-        Private Sub ResizeRulers(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closing
+        Private Sub ResizeRulers(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closing, pctBack.SizeChanged
             ' Rulers are 20 pixels thick and 24 longer than the picture, e.g. width 600 gives a
             ' 624-by-20 ruler.
             HRuler.Size = New Size(pctBack.Width + DefaultState, 20)

@@ -60,8 +60,8 @@ Partial Public Class frmDesign
             Dim pdoc As hjxPrinter.Document = New hjxPrinter.DocumentClass
             Dim pdDefault As hjxPrinter.Page
             Dim ddnmCopy As Integer = 1
-            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select().Length - 1
-                Dim rwCopy As DataRow = _dataSet.Tables("S_Pages").Select()(ddnmStart)
+            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
+                Dim rwCopy As DataRow = _dataSet.Tables("S_Pages").Select("", "FPage")(ddnmStart)
                 ' ddnmCopy holds the 1-based position of the current page, matching the 1-based
                 ' Pages(ddnmStart + 1) used below. If no row matches, it stays 1.
                 If rwCopy.Item("FGuid") = _currentPageRow.Item("FGuid") Then
@@ -86,8 +86,8 @@ Partial Public Class frmDesign
             ' The results for every page are copied back into the S_Pages rows in the same order
             ' they were added.
             pdoc.PageSetting(ddnmCopy)
-            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select().Length - 1
-                Dim rwPage As DataRow = _dataSet.Tables("S_Pages").Select()(ddnmStart)
+            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
+                Dim rwPage As DataRow = _dataSet.Tables("S_Pages").Select("", "FPage")(ddnmStart)
                 Dim pdPage As hjxPrinter.Page = pdoc.Pages(ddnmStart + 1)
                 ' The row changes are committed together at EndEdit.
                 rwPage.BeginEdit()
@@ -141,45 +141,45 @@ Partial Public Class frmDesign
                 Case "PageDel"
                     ' A document must keep at least one page, so a page always remains to show
                     ' after deletion.
-                    If _dataSet.Tables("S_Pages").Select().Length <= 1 Then
+                    If _dataSet.Tables("S_Pages").Select("", "FPage").Length <= 1 Then
                         MsgBox("至少需要一页", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
                         Return
                     End If
                     ' When the current page is the last one, the index steps back by one so it
                     ' stays within the page count after deletion.
-                    If _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1 Then
+                    If _currentPage = _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1 Then
                         DeletePage()
                         _currentPage -= 1
                     Else
                         DeletePage()
                     End If
-                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select("", "FPage")(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageF"
                     If _currentPage = 0 Then Exit Sub
                     ' BindTables runs while _currentPage still refers to the page being left.
                     BindTables()
                     _currentPage = 0
-                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select("", "FPage")(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageP"
                     If _currentPage <= 0 Then Exit Sub
                     BindTables()
                     _currentPage -= 1
-                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select("", "FPage")(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageN"
-                    If _currentPage >= _dataSet.Tables("S_Pages").Select().Length - 1 Then Exit Sub
+                    If _currentPage >= _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1 Then Exit Sub
                     BindTables()
                     _currentPage += 1
-                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
+                    Strguid = _dataSet.Tables("S_Pages").Select("", "FPage")(_currentPage).Item("FGuid")
                     '绑定数据
                     LoadPageBackground(Strguid)
                 Case "PageL"
-                    If _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1 Then Exit Sub
+                    If _currentPage = _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1 Then Exit Sub
                     BindTables()
-                    _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1
-                    Strguid = _dataSet.Tables("S_Pages").Select()(_currentPage).Item("FGuid")
+                    _currentPage = _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
+                    Strguid = _dataSet.Tables("S_Pages").Select("", "FPage")(_currentPage).Item("FGuid")
                     LoadPageBackground(Strguid)
                 Case "PageAdd"
                     ' BindTables runs before the new page is added, while the current page is

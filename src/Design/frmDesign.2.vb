@@ -28,7 +28,7 @@ Partial Public Class frmDesign
         If _dataSet.Tables("S_Pages").Rows.Count = 0 Then
             AddPage2()
         Else
-            LoadPageBackground(_dataSet.Tables("S_Pages").Rows(0).Item("FGuid"))
+            LoadPageBackground(_dataSet.Tables("S_Pages").Select("", "FPage")(0).Item("FGuid"))
         End If
         _isDirty = False
     End Sub

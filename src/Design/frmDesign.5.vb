@@ -15,8 +15,8 @@ Partial Public Class frmDesign
 #Region "Labels状态改变"
     ''' <summary>
     ''' Colours the active table's handles blue and every other table's white. A null activeCtl
-    ''' makes them all white. Tables whose Tag is not a handle hashtable are skipped. Each table's
-    ''' handles are left in the form-level aLabels field.
+    ''' makes them all white. Tables whose Tag is not a handle hashtable are skipped. The active
+    ''' table's handles are left in the form-level aLabels field, whose events resize it.
     ''' </summary>
     Private Sub SetLabelsFor(ByVal activeCtl As Control, ByVal showLabels As Boolean)
         Dim labelColor As Color
@@ -46,6 +46,7 @@ Partial Public Class frmDesign
                     Next
                 End If
             Next
+            If Not activeCtl Is Nothing AndAlso Not activeCtl.Tag Is Nothing Then aLabels = CType(activeCtl.Tag, Hashtable)("Labels")
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         End Try

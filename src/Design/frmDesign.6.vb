@@ -216,7 +216,7 @@ DrawPage:
         End With
         _dataSet.Tables("S_Pages").Rows.Add(mRow)
         ' This is the zero-based index of the row just added.
-        _currentPage = _dataSet.Tables("S_Pages").Select().Length - 1
+        _currentPage = _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
         Call LoadPageBackground(mHotKey)
     End Sub
     ''' <summary>

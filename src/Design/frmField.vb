@@ -33,9 +33,9 @@ Public Class frmField
         ' caught error.
         SaveField()
         Ok = True
-        ' Hide rather than Close keeps the instance alive, so the caller can still read the
-        ' results.
-        Me.Hide()
+        ' Closing a dialog shown with ShowDialog does not dispose it, so the caller can still read
+        ' the results; after Hide, Mono leaves the designer window disabled.
+        Me.Close()
     End Sub
     Private Sub frmField_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -222,7 +222,7 @@ Public Class frmField
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Ok = False
-        Me.Hide()
+        Me.Close()
     End Sub
     Private Sub cmbField_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbField.TextChanged
         Try
@@ -232,7 +232,8 @@ Public Class frmField
             Dim drv() As DataRow = DataStore.Tables("S_ClassField").Select("FName='" & cmbField.Text.Replace("'", "''") & "'")
             If drv.Length > 0 Then
                 Dim dr As DataRow = drv(0)
-                cmbFieldType.SelectedValue = AppHelpers.ToDoubleOrZero(dr("FFieldType"))
+                ' The value takes the list's Integer type: Mono matches it with Equals.
+                cmbFieldType.SelectedValue = CInt(AppHelpers.ToDoubleOrZero(dr("FFieldType")))
                 txtDefaultValue.Text = AppHelpers.ToStringOrEmpty(dr("FDefaultValue"))
                 txtExpressions.Text = AppHelpers.ToStringOrEmpty(dr("FExpressions"))
                 chkAllowEdit.Checked = dr("FAllowEdit")
@@ -258,7 +259,7 @@ Public Class frmField
                 ' Picking an existing name from the list, unlike typing it, also switches FieldID
                 ' to that row.
                 FieldID = CStr(dr("FGuid"))
-                cmbFieldType.SelectedValue = AppHelpers.ToDoubleOrZero(dr("FFieldType"))
+                cmbFieldType.SelectedValue = CInt(AppHelpers.ToDoubleOrZero(dr("FFieldType")))
                 txtDefaultValue.Text = AppHelpers.ToStringOrEmpty(dr("FDefaultValue"))
                 txtExpressions.Text = AppHelpers.ToStringOrEmpty(dr("FExpressions"))
                 chkAllowEdit.Checked = dr("FAllowEdit")

@@ -53,12 +53,12 @@ Namespace Design
                 Exit Sub
             End If
             If UpdateDB() = True Then
-                Me.Hide()
+                Me.Close()
             End If
         End Sub
 
         Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-            Me.Hide()
+            Me.Close()
         End Sub
 
         Private Function BandingFields() As Boolean

@@ -252,7 +252,7 @@ Namespace BillControls
         End Sub
     End Class
 
-    ''' <summary>The eight 6x6 resize handles of one table, 0-based, placed in the given container.</summary>
+    ''' <summary>The eight 6x6 resize handles of one table, 0-based, placed hidden in the given container.</summary>
     Public Class Labels
         Public Event MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
         Public Event MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
@@ -266,7 +266,7 @@ Namespace BillControls
         End Sub
 
         Public Sub Add()
-            Dim handle As New Label With {.Size = New Size(6, 6), .BackColor = Color.White, .BorderStyle = BorderStyle.FixedSingle}
+            Dim handle As New Label With {.Size = New Size(6, 6), .BackColor = Color.White, .BorderStyle = BorderStyle.FixedSingle, .Visible = False}
             AddHandler handle.MouseDown, Sub(sender As Object, e As MouseEventArgs) RaiseEvent MouseDown(sender, e)
             AddHandler handle.MouseMove, Sub(sender As Object, e As MouseEventArgs) RaiseEvent MouseMove(sender, e)
             AddHandler handle.MouseUp, Sub(sender As Object, e As MouseEventArgs) RaiseEvent MouseUp(sender, e)

@@ -37,6 +37,12 @@ namespace DevComponents.DotNetBar
             get { return this.menu.Items; }
         }
 
+        /// <summary>Raises Click also while the button sits on a hidden tab page, as the save prompts expect.</summary>
+        public new void PerformClick()
+        {
+            this.OnClick(System.EventArgs.Empty);
+        }
+
         protected override void OnClick(System.EventArgs e)
         {
             base.OnClick(e);

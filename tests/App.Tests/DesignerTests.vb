@@ -18,10 +18,10 @@ Public Class DesignerTests
     ' Each modal window, each time it is shown, gets the next answer; one not expected is cancelled.
     Private ReadOnly answered As New List(Of Form)
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
-        answered.RemoveAll(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms
             If f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f) Then
                 answered.Add(f)
+                AddHandler f.VisibleChanged, Sub() answered.Remove(f)
                 If answers.Count > 0 Then answers.Dequeue()(f) Else f.DialogResult = DialogResult.Cancel
                 Exit For
             End If
@@ -122,6 +122,7 @@ Public Class DesignerTests
         For Each f As Form In New ArrayList(Application.OpenForms)
             f.Dispose()
         Next
+        Directory.Delete(dir, True)
     End Sub
 
     <Fact>
@@ -178,6 +179,9 @@ Public Class DesignerTests
         Drag(a, New Point(5, 5), New Point(15, 25))
         Assert.Equal(New Point(30, 40), a.Location)
         Assert.Equal(New Point(110, 40), b.Location)
+        ' A click on a selected element keeps the selection and makes it the one the handles resize.
+        Raise(b, "OnClick", EventArgs.Empty)
+        Assert.Same(b, Tables.ActiveControl)
         Dim corner As Label = CType(CType(b.Tag, Hashtable)("Labels"), BillControls.Labels)(7)
         Drag(corner, Point.Empty, corner.PointToClient(frm.pctBack.PointToScreen(New Point(190, 100))))
         Assert.Equal(New Rectangle(110, 40, 80, 60), b.Bounds)
@@ -250,7 +254,9 @@ Public Class DesignerTests
         Dim t As BillControls.Table = AddElement("ColsBox", New Rectangle(30, 40, 120, 25))
         Tool("PageAdd")
         AddElement("TextBox", New Rectangle(10, 10, 40, 20))
-        Reply(DialogResult.OK)
+        AddElement("PayPassword", New Rectangle(10, 50, 40, 20))
+        ' Its settings can't be read here (no OleDb): the prompt to set them is declined.
+        Reply(DialogResult.No, DialogResult.OK)
         Tool("Save")
         Dim file As String = frm.FileName
         frm.Close()
@@ -265,6 +271,7 @@ Public Class DesignerTests
         Assert.Equal(t.TableRows(1).FieldCaption, loaded.TableRows(1).FieldCaption)
         Tool("PageN")
         Assert.Equal(New Rectangle(10, 10, 40, 20), Tables(1).Bounds)
+        Assert.Equal("PayPassword", CType(Tables(2).Tag, Hashtable)("ControlType"))
     End Sub
 
     <Fact>
@@ -279,14 +286,16 @@ Public Class DesignerTests
         Assert.Equal(0, Tables.Count)
         Menu("PageL")
         Assert.Equal(1, Tables.Count)
+        ' Deleting the saved middle page shows the next one; deleting that, with its element, the first.
         Tool("PageP")
         Menu("PageDel")
-        Tool("PageDel")
         Assert.Equal(1, Tables.Count)
+        Tool("PageDel")
+        Assert.Equal(0, Tables.Count)
         Reply(DialogResult.OK)
         Tool("Save")
         Assert.Equal(1, Query(frm.FileName, "Select * From S_Pages").Rows.Count)
-        Assert.Equal(1, Query(frm.FileName, "Select * From S_Controls").Rows.Count)
+        Assert.Equal(0, Query(frm.FileName, "Select * From S_Controls").Rows.Count)
         Reply(DialogResult.OK)
         Tool("PageDel")
         Assert.Equal(1, Data.Tables("S_Pages").Select().Length)

@@ -95,38 +95,40 @@ Public Class DialogTests
 
     <Fact>
     Public Sub FieldDialogSavesNameTypeDefaultAndExpression()
-        Dim ds As New DataSet
-        ds.Tables.Add("S_Class").Columns.AddRange({New DataColumn("FGuid"), New DataColumn("FName")})
-        Dim fields As DataTable = ds.Tables.Add("S_ClassField")
-        For Each c As String In "FGuid S_Class FName FCode FTableName FObject FDefaultValue FExpressions".Split(" "c)
-            fields.Columns.Add(c)
-        Next
-        For Each c As String In "FSource FOrder FFieldType FClassLevel".Split(" "c)
-            fields.Columns.Add(c, GetType(Integer))
-        Next
-        fields.Columns.Add("FIsSystem", GetType(Boolean))
-        fields.Columns.Add("FAllowEdit", GetType(Boolean))
-        ds.Tables.Add("S_Ini").Columns.AddRange({New DataColumn("FGuid"), New DataColumn("FSection"), New DataColumn("FKeyName"), New DataColumn("FKeyValue")})
-        ds.Tables("S_Class").Rows.Add("C1", "单据头")
-        Dim cn As New CommonClass.Connection(IO.Path.GetTempFileName())
+        ' A bill as the designer opens it: the blank template beside the program, with a header class.
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.Copy(CommonClass.PublicInfo.MainPath & "ini/ini.bil", file, True)
+        Dim cn As New CommonClass.Connection(file)
+        Dim ds As DataSet = cn.GetDataSet("S_Ini", "S_Class", "S_ClassField")
+        Dim fields As DataTable = ds.Tables("S_ClassField")
+        Dim header As DataRow = ds.Tables("S_Class").NewRow()
+        header("FGuid") = "C1"
+        header("FName") = "单据头"
+        ds.Tables("S_Class").Rows.Add(header)
         BillLayoutSerializer.AddClassField(cn, ds, "C1", "Bill_X_Header", "单据头")
         Dim bound As Hashtable = BillLayoutSerializer.AddClassField(cn, ds, "C1", "Bill_X_Header", "单据头")
-        fields.Select("FName='字段1'")(0)("FDefaultValue") = "7"
+        Dim field1 As DataRow = fields.Select("FName='字段1'")(0)
+        field1("FFieldType") = 2
+        field1("FDefaultValue") = "7"
 
         Dim form As New Design.frmField With {.DataStore = ds, .DbConnection = cn, .TableID = "C1", .TableName = "Bill_X_Header",
             .TableCaption = "单据头", .FieldID = bound("FieldID"), .FieldCaption = bound("FieldCaption")}
         WhenShown(Of Design.frmField)(
             Sub(f)
                 Raise(f, "OnActivated")
-                Assert.Equal({"字段1", "7"}, {f.cmbField.Text, f.txtDefaultValue.Text})
+                Assert.Equal({"字段1", "2", "7"}, {f.cmbField.Text, CStr(f.cmbFieldType.SelectedValue), f.txtDefaultValue.Text})
                 f.cmbField.Text = "单价"
                 f.cmbFieldType.SelectedValue = 3
                 f.txtDefaultValue.Text = "0"
                 f.txtExpressions.Text = "[数量]*[金额]"
                 f.btnOK.PerformClick()
             End Sub)
+        Dim designer As New Form
+        designer.Show()
         form.ShowDialog()
         Rethrow()
+        Assert.True(designer.Enabled)
+        designer.Close()
 
         Assert.True(form.Ok)
         Assert.Equal("单价", form.FieldCaption)
