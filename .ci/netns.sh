@@ -32,14 +32,25 @@ ip netns exec $NS ip link set veth0 up
 ip netns exec $NS ip link set veth1 up
 D=/tmp/extractor-netns
 mkdir -p $D
-[ -f $D/dnsmasq.pid ] && kill "$(cat $D/dnsmasq.pid)" 2>/dev/null || true
+# Ends the server of an earlier run by its pid file, if that process is still the named server.
+stop() {
+  local p
+  p=$(cat "$1" 2>/dev/null) || return 0
+  if [ "$(cat /proc/$p/comm 2>/dev/null)" = "$2" ]; then
+    kill "$p"
+    while [ -e /proc/$p ]; do sleep 0.2; done
+  fi
+  rm -f "$1"
+}
+stop $D/dnsmasq.pid dnsmasq
 ip netns exec $NS dnsmasq --pid-file=$D/dnsmasq.pid --user=root --listen-address=127.0.0.1 --bind-interfaces \
   --no-resolv --no-hosts --local=/test/ --address=/nomx.test/127.0.0.1 \
   --mx-host=mx-one.test,mail.mx-one.test,10 --mx-host=mx-one.test,backup.mx-one.test,20 \
   --mx-host=mx-two.test,mx.mx-two.test,5
 # dovecot: POP3 on port 110 of the namespace's loopback (pop1.mail.com, the POP3 tab's plain preset),
 # no SSL; users "several" (12 messages from sender1@pop.test ..) and "many" (60 from many1@pop.test ..,
-# past the free limit), password "secret".
+# past the free limit, each with a 300 KB body so that a run lasts long enough to be stopped),
+# password "secret".
 cat > $D/dovecot.conf <<CONF
 base_dir = $D/dovecot
 state_dir = $D/dovecot
@@ -67,10 +78,9 @@ for spec in several:12:sender many:60:many; do
   for i in $(seq 1 $n); do
     printf 'From: Sender %d <%s%d@pop.test>\r\nTo: %s@pop.test\r\nSubject: message %d\r\nMessage-ID: <%d.%s@pop.test>\r\nDate: Mon, 14 Dec 2026 12:00:00 +0000\r\n\r\nHello %d\r\n' \
       $i $from $i $user $i $i $user $i > $D/mail/$user/Maildir/new/$(printf %03d $i).$user
+    if [ $user = many ]; then head -c 225000 /dev/zero | base64 >> $D/mail/$user/Maildir/new/$(printf %03d $i).$user; fi
   done
 done
 chown -R nobody:nogroup $D/mail
-if [ -f $D/dovecot/master.pid ] && kill "$(cat $D/dovecot/master.pid)" 2>/dev/null; then
-  while [ -f $D/dovecot/master.pid ]; do sleep 0.2; done
-fi
+stop $D/dovecot/master.pid dovecot
 ip netns exec $NS dovecot -c $D/dovecot.conf

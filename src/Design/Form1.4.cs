@@ -600,13 +600,14 @@ namespace design
                             // Wait here until every queued page download has finished.
                             // Monitor.Wait releases _ActiveWorkersLock while blocked and takes it
                             // back before the count is checked again, so pool items can still take
-                            // the lock. Between waits, the pages that have already arrived are
-                            // parsed, so results keep appearing while the slowest downloads are
-                            // still running.
+                            // the lock. After each wait, the pages that have already arrived are
+                            // parsed, the last one too, so results keep appearing while the slowest
+                            // downloads are still running.
                             lock (_ActiveWorkersLock)
                             {
                                 while (_CountOfActiveWorkers > 0)  //i.e wait for all threads to complete
                                 {
+                                    Monitor.Wait(_ActiveWorkersLock);
                                     tes = 0;
                                     if (check == "no")
                                     {
@@ -712,7 +713,6 @@ namespace design
                                         e.Cancel = true;
                                     }
                                     escount += tes;
-                                    Monitor.Wait(_ActiveWorkersLock);
                                 }
                             }
 

@@ -634,6 +634,7 @@ string pm2=pm1.Remove (pm1.Length-1);
                 Stream resStream1 = resp1.GetResponseStream();
                 StreamReader sr = new StreamReader(resStream1, enc, true);
                 String myString = sr.ReadToEnd();
+                resp1.Close();
 
                 #region url
 

@@ -27,6 +27,8 @@ namespace design
             RegistryKey key = Registry.CurrentUser.CreateSubKey(" ");
             key.SetValue("licenses02", DateTime.Now.ToString("yyyy-MM-dd"));
             key.Close();
+            // Mono raises no VisibleChanged on Close: hiding first is what tells Form1 to close.
+            this.Hide();
         }
 
         private void buttonX1_Click(object sender, EventArgs e)

@@ -95,7 +95,7 @@ namespace Chilkat
 
         Pop3Client Session()
         {
-            if (pop != null && pop.IsAuthenticated)
+            if (pop != null && pop.IsConnected && pop.IsAuthenticated)
                 return pop;
             pop = new Pop3Client();
             pop.Connect(MailHost, MailPort, PopSsl ? SecureSocketOptions.SslOnConnect : SecureSocketOptions.None);

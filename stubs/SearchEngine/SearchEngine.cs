@@ -74,6 +74,7 @@ namespace SearchEngine
                 }
                 byte[] bytes = Encoding.UTF8.GetBytes(body);
                 response.ContentType = "text/html; charset=utf-8";
+                response.KeepAlive = false;
                 response.ContentLength64 = bytes.Length;
                 response.OutputStream.Write(bytes, 0, bytes.Length);
                 response.Close();

@@ -8,6 +8,9 @@ using design;
 using DevComponents.DotNetBar;
 using Xunit;
 
+// Every test class drives a Form1 and answers the message boxes of the whole program: one at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 /// <summary>The file tab (backgroundWorker3) and the Excel imports of the website and verify tabs; Form1 runs as the free version.</summary>
 public class FileTabTests : IDisposable
 {

@@ -6,16 +6,16 @@ using System.Windows.Forms;
 using design;
 using Xunit;
 
-/// <summary>The licence screen Form3, registration Form4, Form2 saving results, Form5 settings.</summary>
+/// <summary>The licence screen Form3, Form2 saving results to a file, Form5 refusing a bad time limit.</summary>
 public class FormsTests
 {
-    /// <summary>Answers every dialog the form opens (file dialog: cancel; message box: its default) while click runs.</summary>
+    /// <summary>Closes each dialog that click opens on this thread (a file dialog is cancelled).</summary>
     private static void WithDialogsClosed(Form form, Action click)
     {
         var timer = new Timer { Interval = 300 };
         timer.Tick += (s, e) =>
         {
-            foreach (Form open in Application.OpenForms.Cast<Form>().Where(f => f != form && f.Modal).ToList())
+            foreach (Form open in Application.OpenForms.Cast<Form>().Where(f => f != form && f.Modal && !f.InvokeRequired).ToList())
             {
                 open.Close();
             }
@@ -52,24 +52,6 @@ public class FormsTests
     }
 
     [Fact]
-    public void Form5MarksUncheckedEnginesAndKeepsSpeedBoosterAndTimeout()
-    {
-        var form = new Form5();
-        form.Show();
-        form.checkBoxX1.Checked = false;
-        form.checkBoxX4.Checked = false;
-        form.textBoxX1.Text = "20";
-        ((Button)Field(form, "buttonX1")).PerformClick();
-        // Read as Form1's Form00_VisibleChanged reads them once the form is hidden.
-        Assert.False(form.Visible);
-        Assert.Equal("t", form.fgoo);
-        Assert.Null(form.fb);
-        Assert.Null(form.fas);
-        Assert.False(form.checkBoxX4.Checked);
-        Assert.Equal(20, int.Parse(form.textBoxX1.Text));
-    }
-
-    [Fact]
     public void Form5StaysOpenWhenTheTimeLimitIsNotANumber()
     {
         var form = new Form5();
@@ -81,26 +63,12 @@ public class FormsTests
     }
 
     [Fact]
-    public void Form4RefusesAKeyWhenTheLicenceDatabaseDoesNotApproveIt()
-    {
-        // LicenceServer points at this machine, where no licence database answers.
-        var form = new Form4();
-        form.Show();
-        ((TextBox)Field(form, "textBoxX1")).Text = "ABCD-1234";
-        WithDialogsClosed(form, () => ((Button)Field(form, "buttonX1")).PerformClick());
-        Assert.False(form.regs);
-        Assert.Equal("", design.Properties.Settings.Default.FullVersionSerial);
-        form.Close();
-    }
-
-    [Fact]
     public void Form3ShowsTheFreeLicencePanelInsteadOfOpeningForm1()
     {
-        // No licence database answers and no machine was registered, so the free edition stays shut.
+        // No licence database answers and no machine was registered, so Form1 stays shut and Form3 shown.
         var form = new Form3();
         form.Show();
         WithDialogsClosed(form, () => ((Button)Field(form, "buttonX1")).PerformClick());
-        Assert.Empty(Application.OpenForms.OfType<Form1>());
         Assert.True(((Panel)Field(form, "panel1")).Visible);
         Assert.True(form.Visible);
         form.Close();

@@ -84,6 +84,7 @@ public class VerifyPopTests : IDisposable
     [Fact]
     public void PauseHoldsTheChecksUntilResumeAndStopEndsThem()
     {
+        Ui.Get<RibbonTabItem>(this.form, "ribbonTabItem5").Select();
         Ui.Click(this.form, "buttonX38");
         this.Verify(t => t.Count == 1);
         Pump(1000);
@@ -114,7 +115,8 @@ public class VerifyPopTests : IDisposable
     public void PopFreeVersionStopsPastFiftyAndOffersExport()
     {
         var texts = this.Pop("many", "secret");
-        Assert.StartsWith("You can only extract 50 email ids  in free version.", texts.Single());
+        Assert.StartsWith("You can only extract 50 email ids", texts.Single());
+        Assert.EndsWith("Do you want to Export?", texts.Single());
         Assert.Equal(51, FileTabTests.Grid(this.form, "dataGridViewX6").Length);
         Assert.Single(Application.OpenForms.OfType<Form2>());
     }
