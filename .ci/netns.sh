@@ -15,8 +15,10 @@ HOSTS
 ip netns list | grep -qw "^$NS" || ip netns add $NS
 ip netns exec $NS ip link set lo up
 
-# MariaDB for the database tab's MySQL job, on the namespace's loopback, with user extractor.
-if ! ip netns exec $NS mysqladmin ping >/dev/null 2>&1; then
+# MariaDB for the database tab's MySQL job, on the namespace's loopback, with user extractor (a
+# server that the package's install started outside the namespace is moved into it).
+if ! ip netns exec $NS mysqladmin --protocol=tcp -h 127.0.0.1 ping >/dev/null 2>&1; then
+  service mariadb stop >/dev/null 2>&1 || true
   ip netns exec $NS service mariadb start >/dev/null
 fi
 mysql -e "CREATE USER IF NOT EXISTS 'extractor'@'localhost' IDENTIFIED BY 'extractor';

@@ -280,7 +280,7 @@ namespace design
                     {
                         ++gnm1;
 
-                        dataGridViewX1.Rows.Add(gnm1, gurl[index], maill[index]);
+                        dataGridViewX1.Rows.Add(gnm1, gurl[index], maill[index], ph[index]);
 
                         dataGridViewX1.Rows[num2].Selected = true;
                         dataGridViewX1.FirstDisplayedScrollingRowIndex = num2;

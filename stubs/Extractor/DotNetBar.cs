@@ -16,6 +16,28 @@ namespace DevComponents.DotNetBar
 
     public class Office2007RibbonForm : Form
     {
+        private bool closing;
+
+        /// <summary>
+        /// Mono's Application.Exit raises FormClosing again on a form that is already closing, so
+        /// a FormClosing handler that calls Application.Exit would recurse; .NET does not.
+        /// </summary>
+        protected override void OnFormClosing(FormClosingEventArgs e)
+        {
+            if (this.closing)
+            {
+                return;
+            }
+            this.closing = true;
+            try
+            {
+                base.OnFormClosing(e);
+            }
+            finally
+            {
+                this.closing = false;
+            }
+        }
     }
 
     public enum eButtonColor

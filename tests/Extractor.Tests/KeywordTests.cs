@@ -105,6 +105,7 @@ public class KeywordTests : IDisposable
     private string[] Parse(string page)
     {
         int before = Ui.Get<int>(this.form, "gurlcount");
+        Ui.Set(this.form, "poolstring", "srtshopsrt");
         this.form.esearching(page, "http://www.pages.example/page.html");
         int after = Ui.Get<int>(this.form, "gurlcount");
         return Ui.Get<string[]>(this.form, "maill").Skip(before).Take(after - before)
