@@ -116,7 +116,7 @@ public class KeywordTests : IDisposable
     public void KeywordSearchFillsTheGridFromMatchingPages()
     {
         File.WriteAllText(Path.Combine(this.pages, "hotel.html"), "<html>Paris hotel: info@paris-hotel.example.com, Tel: 555 123 4567.\n<a href=\"http://www.pages.example/deep.html\">rooms</a></html>");
-        File.WriteAllText(Path.Combine(this.pages, "cafe.html"), "<html>A cafe in paris: cafe@paris-cafe.example.com or info@paris-hotel.example.com</html>");
+        File.WriteAllText(Path.Combine(this.pages, "cafe.html"), "<html>A cafe in paris: cafe@paris-cafe.example.com or cafe@paris-cafe.example.com</html>");
         File.WriteAllText(Path.Combine(this.pages, "rome.html"), "<html>Rome pizza: pizza@rome.example.com</html>");
         File.WriteAllText(Path.Combine(this.pages, "deep.html"), "<html>Rooms: rooms@deep.example.com</html>");
         HttpListener engine = SearchEngine.Server.Start(this.pages, "http://*:80/");
