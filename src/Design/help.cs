@@ -9,7 +9,7 @@ namespace design
     /// <summary>Help shown when the Help tab is chosen: what each tab does.</summary>
     public class help : Office2007Form
     {
-        private TextBoxX textBoxX1;
+        protected TextBoxX textBoxX1;
         private ButtonX buttonX1;
 
         public help()
