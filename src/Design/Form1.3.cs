@@ -825,7 +825,8 @@ namespace design
         private void backgroundWorker3_ProgressChanged(object sender, ProgressChangedEventArgs e)
         {
             int num1;
-            if (lfwait == 1)
+            // The loading report is the one without an address: lfwait may already be 2 when it arrives.
+            if (e.UserState == null)
                 buttonX27.Visible = true;
             else
             {
