@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 Imports AxhjxControl
 
 Namespace Design
@@ -48,10 +48,9 @@ Namespace Design
             Next
 
             If bFound Then
-                Dim cmd As OleDbDataAdapter
+                Dim cmd As New SqliteDataAdapter("Select * From C_PayPassword", New SqliteConnection(_connection.ConnectionString))
                 Dim dt As New DataTable
                 Try
-                    cmd = New OleDbDataAdapter("Select * From C_PayPassword", New OleDbConnection(_connection.ConnectionString))
                     cmd.Fill(dt)
                     ' A failed query also returns False, so the field counts as unconfigured.
                     If dt.Rows.Count >= 6 Then  '第五个为部门ID,第六个预算指标
@@ -60,7 +59,7 @@ Namespace Design
                         Return False
                     End If
                 Catch
-                    If Not cmd Is Nothing Then cmd.Dispose()
+                    cmd.Dispose()
                     Return False
                 End Try
             End If

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 Namespace Design
 Partial Public Class frmDesign
     Inherits System.Windows.Forms.Form
@@ -11,12 +11,10 @@ Partial Public Class frmDesign
     Private Sub DeletePage()
         ' The GUID is read first because the page row is deleted at the end of this method.
         Dim FGuid As String = _currentPageRow.Item("FGuid")
-        Dim canCommand As OleDbCommand
-        Dim canread As OleDbDataReader
-        ' The page's stored background goes first; if it cannot be reached, the page still goes.
-        Try
-        Dim canConnection As OleDbConnection = New OleDbConnection(_connection.ConnectionString)
-        canCommand = New OleDbCommand("Select * From BackImage Where PageGuid=?")
+        Dim canCommand As SqliteCommand
+        Dim canread As SqliteDataReader
+        Dim canConnection As SqliteConnection = New SqliteConnection(_connection.ConnectionString)
+        canCommand = New SqliteCommand("Select * From BackImage Where PageGuid=?")
         canCommand.Parameters.AddWithValue("@PageGuid", FGuid)
         canConnection.Open()
         canCommand.Connection = canConnection
@@ -31,9 +29,6 @@ Partial Public Class frmDesign
             canConnection.Close()
         End If
         canConnection.Dispose()
-        Catch ex As Exception
-            AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
-        End Try
         ' Every control on this page, with its row and column definitions, is removed before the
         ' page row itself.
         Dim PRoWS() As DataRow = _dataSet.Tables("S_Controls").Select("S_Pages='" & FGuid & "'")

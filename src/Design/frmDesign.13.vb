@@ -1,6 +1,6 @@
 Imports System.IO
 Imports BillControls
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 
 Namespace Design
 Partial Public Class frmDesign
@@ -74,21 +74,21 @@ Partial Public Class frmDesign
     Private Sub SaveBackgroundImage(ByVal PageGuid As String, _
      ByVal imag As Bitmap)
         Dim td As Byte()
-        Dim tcm As OleDbCommand
+        Dim tcm As SqliteCommand
         Dim ms As System.IO.MemoryStream
-        Dim tcn As OleDbConnection
-        Dim tdr As OleDbDataReader
+        Dim tcn As SqliteConnection
+        Dim tdr As SqliteDataReader
         Try
             ms = New System.IO.MemoryStream
             ' Stored as PNG whatever the source format, so the bytes are lossless.
             imag.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
             td = ms.ToArray
-            tcn = New OleDbConnection(_connection.ConnectionString)
+            tcn = New SqliteConnection(_connection.ConnectionString)
             ' The page row is looked up first so an existing image is replaced and a new one
             ' inserted, keeping one BackImage row per PageGuid along this path.
-            tcm = New OleDbCommand("Select * From BackImage Where PageGuid=@guid")
+            tcm = New SqliteCommand("Select * From BackImage Where PageGuid=@guid")
             ' A Nothing page key is sent as an empty string.
-            tcm.Parameters.Add("@guid", OleDbType.VarWChar).Value = If(PageGuid, "")
+            tcm.Parameters.Add("@guid", DbType.String).Value = If(PageGuid, "")
             tcn.Open() '打开数据库连接
             tcm.Connection = tcn
             tdr = tcm.ExecuteReader(CommandBehavior.SingleRow)
@@ -101,12 +101,11 @@ Partial Public Class frmDesign
                 tdr.Close()
                 tcm.CommandText = "Insert Into BackImage(BackImage,PageGuid) Values(@img,@guid)"
             End If
-            ' OleDb binds parameters by position, not name, so the order here must match the
-            ' placeholders; both the Update and the Insert text take the image first and the page
-            ' key second, so this one list serves either statement.
+            ' Both the Update and the Insert text take the image and the page key, so this one list
+            ' serves either statement.
             tcm.Parameters.Clear()
-            tcm.Parameters.Add("@img", OleDbType.Binary).Value = td
-            tcm.Parameters.Add("@guid", OleDbType.VarWChar).Value = If(PageGuid, "")
+            tcm.Parameters.Add("@img", DbType.Binary).Value = td
+            tcm.Parameters.Add("@guid", DbType.String).Value = If(PageGuid, "")
             If tcn.State = ConnectionState.Closed Then
                 tcn.Open()
             End If

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports BillControls
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 
 Namespace Design
 Partial Public Class frmDesign
@@ -19,9 +19,9 @@ Partial Public Class frmDesign
         Dim mFile As IO.FileInfo
         Dim ImgX As Bitmap
         Dim g As System.Drawing.Graphics
-        Dim mCommand As OleDbCommand
-        Dim mDataReader As OleDbDataReader
-        Dim mConnect As OleDbConnection
+        Dim mCommand As SqliteCommand
+        Dim mDataReader As SqliteDataReader
+        Dim mConnect As SqliteConnection
         Try
             DesignBill.StatusMessagePanel.Text = "请稍候，正在" & "转载页面..."
             Dim drs() As DataRow
@@ -109,13 +109,11 @@ Partial Public Class frmDesign
                 End If
             Else
                 mDataSet.Dispose()
-                ' If the stored background cannot be read, the page is drawn on a blank one.
-                Try
-                mConnect = New OleDbConnection(_connection.ConnectionString)
-                ' OLE DB binds "?" by position, not by the parameter name, so the order of added
+                mConnect = New SqliteConnection(_connection.ConnectionString)
+                ' SQLite binds "?" by position, not by the parameter name, so the order of added
                 ' parameters is what counts.
-                mCommand = New OleDbCommand("Select * From BackImage Where PageGuid=?")
-                mCommand.Parameters.Add(New OleDbParameter("PageGuid", A_0))
+                mCommand = New SqliteCommand("Select * From BackImage Where PageGuid=?")
+                mCommand.Parameters.Add(New SqliteParameter("PageGuid", A_0))
                 mConnect.Open()
                 mCommand.Connection = mConnect
                 ' Only the first record for this page is read; the stored bytes must hold a format
@@ -168,9 +166,6 @@ Partial Public Class frmDesign
                         End If
                     End If
                 End If
-                Catch ex As Exception
-                    AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
-                End Try
             End If
             If Not mDataReader Is Nothing Then mDataReader.Close()
             If Not mConnect Is Nothing Then mConnect.Close()

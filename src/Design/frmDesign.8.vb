@@ -146,6 +146,9 @@ Partial Public Class frmDesign
                     Me.F4ComboBox.Visible = False
                     Me.F4Button.Visible = False
             End Select
+            ' Over the grid's own edit box, so that a click opens them.
+            F4ComboBox.BringToFront()
+            F4Button.BringToFront()
         Catch ex As Exception
             ' Errors are reported to the user and not rethrown, so the editors may be left partly
             ' updated.

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On 
 Imports CommonClass.PublicInfo
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 Namespace Design
     Public Class frmPayPassword
 
@@ -11,8 +11,8 @@ Namespace Design
         Public FieldGuid As String
 
         Dim dt As New DataTable()
-        Dim cn As OleDbConnection
-        Dim da As OleDbDataAdapter
+        Dim cn As SqliteConnection
+        Dim da As SqliteDataAdapter
 
         Public Sub New()
             MyBase.New()
@@ -23,8 +23,8 @@ Namespace Design
 
         Private Sub frmPayPassword_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
             Init()
-            cn = New OleDbConnection(Parentcn.ConnectionString)
-            da = New OleDbDataAdapter("Select * From C_PayPassword", cn)
+            cn = New SqliteConnection(Parentcn.ConnectionString)
+            da = New SqliteDataAdapter("Select * From C_PayPassword", cn)
             Try
                 da.Fill(dt)
                 dt.TableName = "C_PayPassword"
@@ -33,7 +33,7 @@ Namespace Design
                 ' A failed read is taken to mean the table does not exist yet. Field is the
                 ' primary key, so there is one row per element plus the PayPassword row.
                 Parentcn.ExecuteNonQuerys("Create Table C_PayPassword(Field Text(30) Primary Key,BandingFGuid Text(36))")
-                da = New OleDbDataAdapter("Select * From C_PayPassword", cn)
+                da = New SqliteDataAdapter("Select * From C_PayPassword", cn)
                 da.Fill(dt)
                 dt.TableName = "C_PayPassword"
                 ' A new table has no saved bindings, so defaults are guessed from field names.
@@ -134,7 +134,7 @@ Namespace Design
             Dim fs() As String
             fs = "Acct:Date:Money:Number:BillType".Split(":")
             ' The left join turns each stored GUID back into a field name for the combo lookup.
-            da = New OleDbDataAdapter("Select Field,BandingFGuid,FName From C_PayPassword Left Join S_ClassField On C_PayPassword.BandingFGuid=S_ClassField.FGuid", New OleDbConnection(Parentcn.ConnectionString))
+            da = New SqliteDataAdapter("Select Field,BandingFGuid,FName From C_PayPassword Left Join S_ClassField On C_PayPassword.BandingFGuid=S_ClassField.FGuid", New SqliteConnection(Parentcn.ConnectionString))
             Dim dtTemp As New DataTable()
             Try
                 da.Fill(dtTemp)

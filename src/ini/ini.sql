@@ -1,7 +1,7 @@
 -- Schema of a .Bill file (an SQLite database reached through CommonClass.Connection). The build
 -- turns it into the blank template ini/ini.bil beside App.exe, which NewFile copies.
 -- BackImage and C_PayPassword are created by the designer when first needed; the C_<class>
--- data tables by publishing.
+-- data tables by publishing. The build fills S_PinYin from Unihan's readings (pinyin.sed).
 Create Table S_Ini (FGuid Text(36) Primary Key, FSection Text(50), FKeyName Text(100), FKeyValue Text(255));
 Create Table S_Pages (FGuid Text(36) Primary Key, FPage Int, FCaption Text(50), FPaperName Text(50), FSize Int,
   FWidth Int, FHeight Int, FTop Int, FLeft Int, FOrientation Int, FDeviceName Text(255), FBackImage Text(255));
@@ -23,8 +23,6 @@ Create Table S_ClassField (FGuid Text(36) Primary Key, S_Class Text(36), FName T
   FTableName Text(100), FSource Int, FOrder Int, FFieldType Int, FClassLevel Int, FIsSystem Boolean, FAllowEdit Boolean,
   FObject Text(36), FDefaultValue Text(255), FExpressions Text, FAction Text, FRelationFields Text);
 Create Table S_PinYin (FText Text(1) Primary Key, FPinYin Text(10));
-Insert Into S_PinYin Values ('字', 'zi');
-Insert Into S_PinYin Values ('段', 'duan');
 Create Table C_BillDef (FGuid Text(36) Primary Key, FCode Text(100), FName Text(100), FHelpCode Text(100),
   FDescription Text(255), FHeadTable Text(255), FEntryTables Text(255), FFootTable Text(255));
 Create Table T_Ini (FFileName Text(100), FSection Text(50), FKeyName Text(100), FKeyValue Text(255));

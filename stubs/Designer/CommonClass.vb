@@ -18,7 +18,7 @@ Namespace CommonClass
 
         Public ReadOnly Property ConnectionString() As String
             Get
-                Return "Data Source=" & _fileName & ";Version=3;"
+                Return "Data Source=" & _fileName & ";Version=3;FailIfMissing=True;"
             End Get
         End Property
 

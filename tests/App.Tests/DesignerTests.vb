@@ -17,10 +17,12 @@ Public Class DesignerTests
 
     ' Each modal window, each time it is shown, gets the next answer; one not expected is cancelled.
     Private ReadOnly answered As New List(Of Form)
+    Private windowsShown As Integer
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
         For Each f As Form In Application.OpenForms
             If f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f) Then
                 answered.Add(f)
+                windowsShown += 1
                 AddHandler f.VisibleChanged, Sub() answered.Remove(f)
                 If answers.Count > 0 Then answers.Dequeue()(f) Else f.DialogResult = DialogResult.Cancel
                 Exit For
@@ -221,7 +223,8 @@ Public Class DesignerTests
         Assert.Equal(80, t.Transparency)
         F4Row("粗体")
         Dim combo As ComboBox = CType(Field(frm, "F4ComboBox"), ComboBox)
-        Assert.True(combo.Visible)
+        ' Shown over the grid's edit box, so that a click on it opens it.
+        Assert.Same(combo, frm.F4Grid.GetChildAtPoint(combo.Location + New Size(combo.Width \ 2, combo.Height \ 2), GetChildAtPointSkip.Invisible))
         Raise(combo, "OnDropDown", EventArgs.Empty)
         combo.SelectedIndex = 0
         Assert.True(t.TableCols(1).FontBold)
@@ -239,7 +242,9 @@ Public Class DesignerTests
                 dialog.Grid.Rows(0).Cells(1).Value = "2"
                 dialog.btnOk.PerformClick()
             End Sub)
-        CType(Field(frm, "F4Button"), Button).PerformClick()
+        Dim button As Button = CType(Field(frm, "F4Button"), Button)
+        Assert.Same(button, frm.F4Grid.GetChildAtPoint(button.Location + New Size(button.Width \ 2, button.Height \ 2), GetChildAtPointSkip.Invisible))
+        button.PerformClick()
         Assert.Equal(2, t.TableCols.Count)
         Assert.Equal(76, t.TableCols(1).Width)
         Assert.Equal(-1, t.TableCols(2).Width)
@@ -252,10 +257,16 @@ Public Class DesignerTests
     Public Sub SavedBillOpensWithItsPagesAndElements()
         Start()
         Dim t As BillControls.Table = AddElement("ColsBox", New Rectangle(30, 40, 120, 25))
+        Using image As New Bitmap(40, 30)
+            Graphics.FromImage(image).Clear(Color.Red)
+            image.Save(Path.Combine(dir, "back.png"), Imaging.ImageFormat.Png)
+        End Using
+        PickFile(frm.ofdOpenFile, "back.png")
+        Tool("BackImage")
         Tool("PageAdd")
         AddElement("TextBox", New Rectangle(10, 10, 40, 20))
         AddElement("PayPassword", New Rectangle(10, 50, 40, 20))
-        ' Its settings can't be read here (no OleDb): the prompt to set them is declined.
+        ' Its settings are not made yet: the prompt to set them is declined.
         Reply(DialogResult.No, DialogResult.OK)
         Tool("Save")
         Dim file As String = frm.FileName
@@ -269,9 +280,53 @@ Public Class DesignerTests
         Assert.Equal(New Rectangle(30, 40, 120, 25), loaded.Bounds)
         Assert.Equal(Color.SeaGreen.ToArgb(), loaded.BackColor.ToArgb())
         Assert.Equal(t.TableRows(1).FieldCaption, loaded.TableRows(1).FieldCaption)
+        Assert.Equal(Color.Red.ToArgb(), CType(frm.pctBack.Image, Bitmap).GetPixel(20, 15).ToArgb())
         Tool("PageN")
         Assert.Equal(New Rectangle(10, 10, 40, 20), Tables(1).Bounds)
         Assert.Equal("PayPassword", CType(Tables(2).Tag, Hashtable)("ControlType"))
+    End Sub
+
+    <Fact>
+    Public Sub PayPasswordSettingsAreMadeByDoubleClickSavedAndReadBack()
+        Start()
+        AddElement("PayPassword", New Rectangle(10, 50, 40, 20))
+        For i As Integer = 1 To 3
+            AddElement("TextBox", New Rectangle(10, 80 + 30 * i, 40, 20))
+        Next
+        Dim names As New List(Of String)
+        For Each r As DataRow In Data.Tables("S_ClassField").Select("FIsSystem=0", "FName")
+            names.Add(CStr(r("FName")))
+        Next
+        ' The issue date and the amount take fields of the date and money types.
+        Data.Tables("S_ClassField").Select("FName='" & names(1) & "'")(0)("FFieldType") = 4
+        Data.Tables("S_ClassField").Select("FName='" & names(2) & "'")(0)("FFieldType") = 3
+        Dim chosen() As String = {names(3), names(1), names(2), names(0), "2"}
+        Dim shown As New List(Of String)
+        For Each choose As Boolean In New Boolean() {True, False}
+            answers.Enqueue(
+                Sub(f)
+                    Dim d As Design.frmPayPassword = CType(f, Design.frmPayPassword)
+                    Dim boxes() As ComboBox = {d.cmbAcct, d.cmbDate, d.cmbMoney, d.cmbNumber}
+                    For i As Integer = 0 To 3
+                        If choose Then boxes(i).SelectedIndex = boxes(i).FindStringExact(chosen(i)) Else shown.Add(boxes(i).Text)
+                    Next
+                    If choose Then d.cmbBillType.SelectedIndex = 2 Else shown.Add(CStr(d.cmbBillType.SelectedIndex))
+                    If choose Then d.btnOK.PerformClick() Else d.btnCancel.PerformClick()
+                End Sub)
+            Raise(Tables(1), "OnClick", EventArgs.Empty)
+            Raise(Tables(1), "OnDoubleClick", EventArgs.Empty)
+            If choose Then
+                ' Saved without asking for the settings again: the one window is its message.
+                Dim before As Integer = windowsShown
+                Reply(DialogResult.OK)
+                Tool("Save")
+                Assert.Equal(before + 1, windowsShown)
+                Dim file As String = frm.FileName
+                frm.Close()
+                Start(file)
+            End If
+        Next
+        Assert.Equal(chosen, shown.ToArray())
     End Sub
 
     <Fact>
@@ -321,6 +376,10 @@ Public Class DesignerTests
     Public Sub PublishMakesTheDataTablesAndTheBillDefinition()
         Start()
         AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        F4Row("字段名")
+        Dim box As TextBox = CType(Field(frm, "F4TextBox"), TextBox)
+        Raise(box, "OnKeyPress", New KeyPressEventArgs("金"c))
+        box.Text = "金额"
         AddElement("Table", New Rectangle(10, 60, 200, 60))
         Reply(DialogResult.OK)
         Tool("Issuance")
@@ -328,7 +387,7 @@ Public Class DesignerTests
         Assert.Equal("Bill_start_Header", def("FHeadTable"))
         Assert.Equal("Bill_start_Entry_1", def("FEntryTables"))
         Assert.Equal(5, Query(frm.FileName, "Select * From C_Bill_start_Header").Columns.Count)
-        Assert.Equal("ziduan1", Query(frm.FileName, "Select * From C_Bill_start_Header").Columns(4).ColumnName)
+        Assert.Equal("jine", Query(frm.FileName, "Select * From C_Bill_start_Header").Columns(4).ColumnName)
         Assert.Equal(1, Query(frm.FileName, "Select * From T_Ini Where FKeyName='Issuance'").Rows.Count)
     End Sub
 

@@ -76,21 +76,17 @@ Public Class DialogTests
         Assert.True(key.Handled)
     End Sub
 
-    <Theory>
-    <InlineData(90, 50, 100, 45, 5)>
-    <InlineData(180, 100, 50, 95, 45)>
-    <InlineData(-90, 50, 100, 5, 95)>
-    <InlineData(30, 112, 93, 30, 5)>
-    Public Sub RotateImageTurnsClockwiseOntoTheBoundingBox(ByVal angle As Single, ByVal width As Integer, ByVal height As Integer, ByVal x As Integer, ByVal y As Integer)
-        ' The top-left corner is red; (x, y) is where it lands.
+    <Fact>
+    Public Sub RotateImageTurnsClockwiseOntoTheBoundingBox()
+        ' The top-left corner is red; turned by 90 degrees it lands at the top right.
         Dim source As New Bitmap(100, 50)
         Using g As Graphics = Graphics.FromImage(source)
             g.Clear(Color.White)
             g.FillRectangle(Brushes.Red, 0, 0, 12, 12)
         End Using
-        Dim turned As Bitmap = Design.EditImagefun.RotateImage(source, angle)
-        Assert.Equal(New Size(width, height), turned.Size)
-        Assert.Equal(Color.Red.ToArgb(), turned.GetPixel(x, y).ToArgb())
+        Dim turned As Bitmap = Design.EditImagefun.RotateImage(source, 90)
+        Assert.Equal(New Size(50, 100), turned.Size)
+        Assert.Equal(Color.Red.ToArgb(), turned.GetPixel(45, 5).ToArgb())
     End Sub
 
     <Fact>

@@ -1,24 +1,12 @@
 Imports System.IO
 
-''' <summary>AppHelpers and BillLayoutSerializer, on a bill file made from the shipped schema.</summary>
+''' <summary>AppHelpers and BillLayoutSerializer, on a copy of the blank template that the build makes.</summary>
 Public Class HelpersTests
 
     Private Shared Function NewBill() As CommonClass.Connection
-        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(dir, "src", "ini", "ini.sql"))
-            dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar))
-        End While
-        Dim script As String = ""
-        For Each line As String In File.ReadAllLines(Path.Combine(dir, "src", "ini", "ini.sql"))
-            If Not line.StartsWith("--") Then script &= line & vbLf
-        Next
-        Dim sqls As New Collection
-        For Each sql As String In script.Split(";"c)
-            If sql.Trim() <> "" Then sqls.Add(sql)
-        Next
-        Dim cn As New CommonClass.Connection(Path.GetTempFileName())
-        Assert.NotEqual(-1, cn.ExecuteNonQuerys(sqls))
-        Return cn
+        Dim copy As String = Path.GetTempFileName()
+        File.Copy(Path.Combine(CommonClass.PublicInfo.MainPath, "ini", "ini.bil"), copy, True)
+        Return New CommonClass.Connection(copy)
     End Function
 
     Private Shared Sub AddField(ByVal ds As DataSet, ByVal classGuid As String, ByVal name As String, ByVal code As String, ByVal allowEdit As Boolean)
