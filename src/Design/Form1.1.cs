@@ -983,6 +983,12 @@ namespace design
         {
             progressBarX1.MarqueeAnimationSpeed = 100;
             progressBarX1.Visible = false;
+            // A phone found after its row was added reaches it now: this run's rows are the last
+            // bckd rows before the new-row line.
+            for (int ff = 0; ff < this.bckd; ff++)
+            {
+                this.dataGridViewX4.Rows[this.dataGridViewX4.Rows.Count - 1 - this.bckd + ff].Cells[2].Value = phdb[ff];
+            }
             // Export from the database grid works only while dexp is true. It is set just for
             // these prompts, and PerformClick runs the export synchronously before dexp goes back
             // to false.

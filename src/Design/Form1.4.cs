@@ -756,9 +756,9 @@ namespace design
                     {
                         if (!reg)
                         {
-                            // Unregistered copies stop adding rows once dataGridViewX3 has more
-                            // than 50 rows.
-                            if (dataGridViewX3.Rows.Count > 50)
+                            // Unregistered copies stop adding rows once dataGridViewX3 has 50
+                            // rows.
+                            if (dataGridViewX3.Rows.Count >= 50)
                             {
                                 break;
                             }

@@ -741,9 +741,9 @@ namespace design
                     Chilkat.StringArray onGroup = new Chilkat.StringArray();
                     while (i < numAvailable)
                     {
-                        // Without reg, the loop stops once more than 50 addresses are held. The
-                        // same check inside the message loop ends the current window.
-                        if (!reg && popemailcount > 50)
+                        // Without reg, the loop stops once 50 addresses are held. The same check
+                        // inside the message loop ends the current window.
+                        if (!reg && popemailcount >= 50)
                         {
                             break;
                         }
@@ -799,7 +799,7 @@ namespace design
                                 {
                                     bw.ReportProgress(pvalue);
                                 }
-                                if (!reg && popemailcount > 50)
+                                if (!reg && popemailcount >= 50)
                                 {
                                     break;
                                 }
@@ -898,7 +898,7 @@ namespace design
                     
                         for (int i = bck7; i < popemailcount; i++)
                         {
-                            dataGridViewX6.Rows.Add((i), popemail[i]);
+                            dataGridViewX6.Rows.Add((i + 1), popemail[i]);
                             dataGridViewX6.Rows[i].Selected = true;
                         }
                         

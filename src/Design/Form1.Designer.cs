@@ -1797,6 +1797,7 @@ namespace design
             // 
             // dataGridViewX3
             // 
+            this.dataGridViewX3.AllowUserToAddRows = false;
             this.dataGridViewX3.Columns.AddRange(new System.Windows.Forms.DataGridViewColumn[] {
             this.colX3No,
             this.colX3URL,

@@ -458,6 +458,7 @@ string b1 = "http://www.bing.com/search?q={0}&go=&qs=n&sk=&sc=5-15&filt=all&firs
 string p = "http://www.google.com/search?num=100&q={0}&btnG=Search&start={1}&sa=N";
 string ya = "http://search.yahoo.com/search?p={0}&b={1}";
     int lis=0;
+    Array.Clear(searchlist, 0, searchlist.Length);
 
 if (fgo != "t")
         {

@@ -47,6 +47,7 @@ namespace design
             this.textBoxX1.Border.Class = "TextBoxBorder";
             this.textBoxX1.Location = new Point(12, 35);
             this.textBoxX1.Multiline = true;
+            this.textBoxX1.AcceptsReturn = true;
             this.textBoxX1.ScrollBars = ScrollBars.Vertical;
             this.textBoxX1.Size = new Size(300, 200);
             this.textBoxX1.TabIndex = 0;

@@ -45,10 +45,15 @@ namespace DevComponents.DotNetBar
         OrangeWithBackground
     }
 
-    /// <summary>A button that, with AutoExpandOnClick, drops down its SubItems when clicked.</summary>
+    /// <summary>
+    /// A button whose SubItems drop down from its expand part, the arrow drawn at its right edge;
+    /// a click elsewhere raises Click, and with AutoExpandOnClick also drops them down.
+    /// </summary>
     public class ButtonX : Button
     {
+        private const int ExpandWidth = 14;
         private readonly ContextMenuStrip menu = new ContextMenuStrip();
+        private bool expand;
 
         public bool AutoExpandOnClick { get; set; }
 
@@ -65,12 +70,32 @@ namespace DevComponents.DotNetBar
             this.OnClick(System.EventArgs.Empty);
         }
 
+        protected override void OnMouseUp(MouseEventArgs e)
+        {
+            this.expand = this.menu.Items.Count > 0 && e.X >= this.Width - ExpandWidth;
+            base.OnMouseUp(e);
+            this.expand = false;
+        }
+
         protected override void OnClick(System.EventArgs e)
         {
-            base.OnClick(e);
-            if (this.AutoExpandOnClick && this.menu.Items.Count > 0 && this.IsHandleCreated)
+            if (!this.expand)
+            {
+                base.OnClick(e);
+            }
+            if ((this.expand || this.AutoExpandOnClick) && this.menu.Items.Count > 0 && this.IsHandleCreated)
             {
                 this.menu.Show(this, new Point(0, this.Height));
+            }
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (this.menu.Items.Count > 0)
+            {
+                int x = this.Width - ExpandWidth / 2, y = this.Height / 2;
+                e.Graphics.FillPolygon(Brushes.Black, new[] { new Point(x - 4, y - 2), new Point(x + 4, y - 2), new Point(x, y + 2) });
             }
         }
     }

@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using System.Reflection;
+using System.Threading;
 using System.Windows.Forms;
 using design;
 using MySql.Data.MySqlClient;
@@ -18,19 +19,24 @@ public class DatabaseTests : IDisposable
     public DatabaseTests()
     {
         Sql("CREATE DATABASE IF NOT EXISTS extractor_tests");
-        Sql("DROP TABLE IF EXISTS contacts, `odd``name`, many",
-            "CREATE TABLE contacts (id INT, name VARCHAR(40), email VARCHAR(80), phone VARCHAR(40))",
-            "INSERT INTO contacts VALUES (1, 'Ann', 'ann@shop.example.com', '555 123 4567'), (2, 'Bob', 'bob@shop.example.com', '(555) 987-6543'),"
-            + " (3, 'Ann again', 'ann@shop.example.com', '555 123 4567'), (4, 'Cy', 'write to cy@corp.example.com', 'none')",
-            "CREATE TABLE `odd``name` (email VARCHAR(80))",
-            "INSERT INTO `odd``name` VALUES ('odd@name.example.com')",
-            "CREATE TABLE many (email VARCHAR(80))",
-            "INSERT INTO many VALUES " + string.Join(",", Enumerable.Range(1, 60).Select(i => "('user" + i + "@many.example.com')")));
+        Sql("DROP TABLE IF EXISTS contacts, `odd``name`, many; CREATE TABLE contacts (id INT, name VARCHAR(40), email VARCHAR(80), phone VARCHAR(40));"
+            + " CREATE TABLE `odd``name` (email VARCHAR(80)); CREATE TABLE many (email VARCHAR(80))");
+        foreach (object[] row in new[] { new object[] { 1, "Ann", "ann@shop.example.com", "555 123 4567" }, new object[] { 2, "Bob", "bob@shop.example.com", "(555) 987-6543" },
+            new object[] { 3, "Ann again", "ann@shop.example.com", "555 123 4567" }, new object[] { 4, "Cy", "write to cy@corp.example.com", "none" } })
+        {
+            Sql("INSERT INTO contacts VALUES (@p0, @p1, @p2, @p3)", row);
+        }
+        Sql("INSERT INTO `odd``name` VALUES (@p0)", "odd@name.example.com");
+        foreach (int i in Enumerable.Range(1, 60))
+        {
+            Sql("INSERT INTO many VALUES (@p0)", "user" + i + "@many.example.com");
+        }
         this.form.Show();
     }
 
     public void Dispose()
     {
+        WindowsFormsSynchronizationContext.AutoInstall = true;
         foreach (Form open in Application.OpenForms.Cast<Form>().Where(f => f != this.form).ToList())
         {
             open.Dispose();
@@ -38,15 +44,18 @@ public class DatabaseTests : IDisposable
         this.form.Dispose();
     }
 
-    private static void Sql(params string[] statements)
+    /// <summary>Runs the statements with values as the parameters @p0, @p1, ...</summary>
+    private static void Sql(string statements, params object[] values)
     {
-        using (var connection = new MySqlConnection(Server + (statements[0].StartsWith("CREATE DATABASE") ? "" : "DATABASE=extractor_tests;")))
+        using (var connection = new MySqlConnection(Server + (statements.StartsWith("CREATE DATABASE") ? "" : "DATABASE=extractor_tests;")))
         {
-            connection.Open();
-            foreach (string statement in statements)
+            var command = new MySqlCommand(statements, connection);
+            for (int i = 0; i < values.Length; i++)
             {
-                new MySqlCommand(statement, connection).ExecuteNonQuery();
+                command.Parameters.AddWithValue("@p" + i, values[i]);
             }
+            connection.Open();
+            command.ExecuteNonQuery();
         }
     }
 
@@ -86,6 +95,7 @@ public class DatabaseTests : IDisposable
     [Fact]
     public void MySqlTableFillsTheGridOnceEachAndExportsIt()
     {
+        Waiting.Install(this.form);
         var texts = this.ExtractMySql("extractor_tests", "extractor", "contacts");
         string[][] rows = this.Grid();
         Assert.Equal(new[] { "ann@shop.example.com", "bob@shop.example.com", "cy@corp.example.com" }, rows.Select(r => r[1]).OrderBy(s => s));
@@ -94,6 +104,16 @@ public class DatabaseTests : IDisposable
         string csv = Application.OpenForms.OfType<Form2>().Single().sb.ToString();
         Assert.Equal(4, csv.Split(new[] { "\r\n" }, StringSplitOptions.RemoveEmptyEntries).Length);
         Assert.Contains("ann@shop.example.com", csv);
+        // A left click (WM_LBUTTONDOWN, WM_LBUTTONUP) on Export's expand part, the arrow at its right edge.
+        Button export = Ui.Get<Button>(this.form, "buttonX29");
+        foreach (int message in new[] { 0x201, 0x202 })
+        {
+            typeof(Control).GetMethod("WndProc", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(export,
+                new object[] { Message.Create(export.Handle, message, (IntPtr)1, (IntPtr)(export.Height / 2 << 16 | export.Width - 4)) });
+        }
+        Assert.True(Ui.Get<ToolStripItem>(this.form, "buttonItem14").Visible && Ui.Get<ToolStripItem>(this.form, "buttonItem15").Visible);
+        Ui.Get<ToolStripItem>(this.form, "buttonItem15").PerformClick();
+        Assert.Equal(csv, Application.OpenForms.OfType<Form2>().Last().sb.ToString());
     }
 
     [Fact]
@@ -132,5 +152,30 @@ public class DatabaseTests : IDisposable
         this.Tab("tabPage3");
         Ui.Get<Control>(this.form, "txtdatasource").Text = "/tmp/none.accdb";
         Assert.Contains("Please chek the database name you specified is exist", Ui.Run(() => Ui.Click(this.form, "buttonX32"), texts => texts.Any()));
+    }
+}
+
+/// <summary>
+/// Runs each callback a worker posts on the form's thread and waits for it, as a form that keeps up handles
+/// each report before the worker goes on. Forms opened meanwhile keep it: the tests' Dispose sets AutoInstall again.
+/// </summary>
+internal class Waiting : SynchronizationContext
+{
+    private readonly Control form;
+
+    private Waiting(Control form)
+    {
+        this.form = form;
+    }
+
+    public static void Install(Control form)
+    {
+        WindowsFormsSynchronizationContext.AutoInstall = false;
+        SetSynchronizationContext(new Waiting(form));
+    }
+
+    public override void Post(SendOrPostCallback callback, object state)
+    {
+        this.form.Invoke(callback, state);
     }
 }

@@ -132,6 +132,17 @@ public class KeywordTests : IDisposable
             Assert.Equal("http://www.pages.example/hotel.html", rows.Single(r => r[2] == "info@paris-hotel.example.com")[1].Trim());
             Assert.Contains(rows, r => r[3] == "Tel: 555 123 4567");
             Assert.All(rows, r => Assert.Equal("paris", r[4]));
+            // Stop clears the tab; a second search, with Ask alone, gives only its own keyword's pages.
+            Ui.Click(this.form, "buttonX11");
+            Ui.Get<ToolStripItem>(this.form, "buttonItem7").PerformClick();
+            Form5 settings = Application.OpenForms.OfType<Form5>().Single();
+            settings.checkBoxX1.Checked = settings.checkBoxX2.Checked = settings.checkBoxX3.Checked = false;
+            Ui.Click(settings, "buttonX1");
+            Ui.Get<Control>(this.form, "textBoxX4").Text = "rome";
+            Assert.Equal(new[] { "email found 1" }, Ui.Run(() => Ui.Click(this.form, "buttonX9"), t => !worker.IsBusy && t.Any()));
+            Assert.Equal(new[] { "pizza@rome.example.com" }, this.Grid().Select(r => r[2]));
+            Ui.Get<ToolStripItem>(this.form, "buttonItem11").PerformClick();
+            Assert.EndsWith(",pizza@rome.example.com,,rome\r\n", Application.OpenForms.OfType<Form2>().Single().sb.ToString());
         }
         finally
         {

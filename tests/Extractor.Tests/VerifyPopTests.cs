@@ -27,6 +27,7 @@ public class VerifyPopTests : IDisposable
 
     public void Dispose()
     {
+        WindowsFormsSynchronizationContext.AutoInstall = true;
         foreach (Form open in Application.OpenForms.Cast<Form>().Where(f => f != this.form).ToList())
         {
             open.Dispose();
@@ -105,19 +106,20 @@ public class VerifyPopTests : IDisposable
     [Fact]
     public void PopPutsEachSenderInTheGridAndExportsIt()
     {
+        Waiting.Install(this.form);
         Assert.Equal(new[] { "Extraction completed." }, this.Pop("several", "secret"));
         string[] senders = Enumerable.Range(1, 12).Select(i => "sender" + i + "@pop.test").ToArray();
-        Assert.Equal(senders, FileTabTests.Grid(this.form, "dataGridViewX6").Select(r => r[1]));
+        Assert.Equal(senders.Select((s, i) => (i + 1) + " " + s), FileTabTests.Grid(this.form, "dataGridViewX6").Select(r => r[0] + " " + r[1]));
         Assert.Equal(senders, this.Export("buttonX42").Split(new[] { "\r\n" }, StringSplitOptions.RemoveEmptyEntries).Skip(1).Select(l => l.Split(',')[1]));
     }
 
     [Fact]
-    public void PopFreeVersionStopsPastFiftyAndOffersExport()
+    public void PopFreeVersionStopsAtFiftyAndOffersExport()
     {
         var texts = this.Pop("many", "secret");
         Assert.StartsWith("You can only extract 50 email ids", texts.Single());
         Assert.EndsWith("Do you want to Export?", texts.Single());
-        Assert.Equal(51, FileTabTests.Grid(this.form, "dataGridViewX6").Length);
+        Assert.Equal(50, FileTabTests.Grid(this.form, "dataGridViewX6").Length);
         Assert.Single(Application.OpenForms.OfType<Form2>());
     }
 
