@@ -275,6 +275,8 @@ Public Class DesignerTests
         PickFile(frm.ofdOpenFile, "start.Bill")
         Tool("Open")
         Assert.Equal(file, frm.FileName)
+        ' The missing file it started on failed to open and was not made.
+        Assert.False(IO.File.Exists(Path.Combine(dir, "other.Bill")))
         Assert.Equal(1, Tables.Count)
         Dim loaded As BillControls.Table = Tables(1)
         Assert.Equal(New Rectangle(30, 40, 120, 25), loaded.Bounds)
