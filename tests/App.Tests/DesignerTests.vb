@@ -302,33 +302,37 @@ Public Class DesignerTests
         ' The issue date and the amount take fields of the date and money types.
         Data.Tables("S_ClassField").Select("FName='" & names(1) & "'")(0)("FFieldType") = 4
         Data.Tables("S_ClassField").Select("FName='" & names(2) & "'")(0)("FFieldType") = 3
-        Dim chosen() As String = {names(3), names(1), names(2), names(0), "2"}
-        Dim shown As New List(Of String)
-        For Each choose As Boolean In New Boolean() {True, False}
-            answers.Enqueue(
-                Sub(f)
-                    Dim d As Design.frmPayPassword = CType(f, Design.frmPayPassword)
-                    Dim boxes() As ComboBox = {d.cmbAcct, d.cmbDate, d.cmbMoney, d.cmbNumber}
-                    For i As Integer = 0 To 3
-                        If choose Then boxes(i).SelectedIndex = boxes(i).FindStringExact(chosen(i)) Else shown.Add(boxes(i).Text)
-                    Next
-                    If choose Then d.cmbBillType.SelectedIndex = 2 Else shown.Add(CStr(d.cmbBillType.SelectedIndex))
-                    If choose Then d.btnOK.PerformClick() Else d.btnCancel.PerformClick()
-                End Sub)
-            Raise(Tables(1), "OnClick", EventArgs.Empty)
-            Raise(Tables(1), "OnDoubleClick", EventArgs.Empty)
-            If choose Then
-                ' Saved without asking for the settings again: the one window is its message.
-                Dim before As Integer = windowsShown
-                Reply(DialogResult.OK)
-                Tool("Save")
-                Assert.Equal(before + 1, windowsShown)
-                Dim file As String = frm.FileName
-                frm.Close()
-                Start(file)
-            End If
-        Next
-        Assert.Equal(chosen, shown.ToArray())
+        ' The settings dialog, opened as a double-click on the element opens it.
+        Dim openSettings As Action(Of Action(Of Design.frmPayPassword)) =
+            Sub(answer)
+                answers.Enqueue(Sub(f) answer(CType(f, Design.frmPayPassword)))
+                Raise(Tables(1), "OnClick", EventArgs.Empty)
+                Raise(Tables(1), "OnDoubleClick", EventArgs.Empty)
+            End Sub
+        openSettings(
+            Sub(d)
+                d.cmbAcct.SelectedIndex = d.cmbAcct.FindStringExact(names(3))
+                d.cmbDate.SelectedIndex = d.cmbDate.FindStringExact(names(1))
+                d.cmbMoney.SelectedIndex = d.cmbMoney.FindStringExact(names(2))
+                d.cmbNumber.SelectedIndex = d.cmbNumber.FindStringExact(names(0))
+                d.cmbBillType.SelectedIndex = 2
+                d.btnOK.PerformClick()
+            End Sub)
+        ' Saved without asking for the settings again: the one window is its message.
+        Dim before As Integer = windowsShown
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Assert.Equal(before + 1, windowsShown)
+        Dim file As String = frm.FileName
+        frm.Close()
+        Start(file)
+        Dim shown() As String = Nothing
+        openSettings(
+            Sub(d)
+                shown = {d.cmbAcct.Text, d.cmbDate.Text, d.cmbMoney.Text, d.cmbNumber.Text, CStr(d.cmbBillType.SelectedIndex)}
+                d.btnCancel.PerformClick()
+            End Sub)
+        Assert.Equal({names(3), names(1), names(2), names(0), "2"}, shown)
     End Sub
 
     <Fact>
