@@ -983,10 +983,11 @@ namespace design
         {
             progressBarX1.MarqueeAnimationSpeed = 100;
             progressBarX1.Visible = false;
-            // A phone found after its row was added reaches it now: this run's rows are the last
-            // bckd rows before the new-row line.
+            // An e-mail or phone found after its row was added reaches it now: this run's rows are
+            // the last bckd rows before the new-row line.
             for (int ff = 0; ff < this.bckd; ff++)
             {
+                this.dataGridViewX4.Rows[this.dataGridViewX4.Rows.Count - 1 - this.bckd + ff].Cells[1].Value = emaildb[ff];
                 this.dataGridViewX4.Rows[this.dataGridViewX4.Rows.Count - 1 - this.bckd + ff].Cells[2].Value = phdb[ff];
             }
             // Export from the database grid works only while dexp is true. It is set just for

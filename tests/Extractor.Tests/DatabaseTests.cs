@@ -19,14 +19,16 @@ public class DatabaseTests : IDisposable
     public DatabaseTests()
     {
         Sql("CREATE DATABASE IF NOT EXISTS extractor_tests");
-        Sql("DROP TABLE IF EXISTS contacts, `odd``name`, many; CREATE TABLE contacts (id INT, name VARCHAR(40), email VARCHAR(80), phone VARCHAR(40));"
-            + " CREATE TABLE `odd``name` (email VARCHAR(80)); CREATE TABLE many (email VARCHAR(80))");
+        Sql("DROP TABLE IF EXISTS contacts, `odd``name`, many, phonefirst; CREATE TABLE contacts (id INT, name VARCHAR(40), email VARCHAR(80), phone VARCHAR(40));"
+            + " CREATE TABLE `odd``name` (email VARCHAR(80)); CREATE TABLE many (email VARCHAR(80)); CREATE TABLE phonefirst (phone VARCHAR(40), email VARCHAR(80))");
         foreach (object[] row in new[] { new object[] { 1, "Ann", "ann@shop.example.com", "555 123 4567" }, new object[] { 2, "Bob", "bob@shop.example.com", "(555) 987-6543" },
             new object[] { 3, "Ann again", "ann@shop.example.com", "555 123 4567" }, new object[] { 4, "Cy", "write to cy@corp.example.com", "none" } })
         {
             Sql("INSERT INTO contacts VALUES (@p0, @p1, @p2, @p3)", row);
         }
         Sql("INSERT INTO `odd``name` VALUES (@p0)", "odd@name.example.com");
+        Sql("INSERT INTO phonefirst VALUES (@p0, @p1), (@p2, @p3), (@p4, @p5)",
+            "555 100 2000", "ann@pf.example.com", "555 300 4000", "bob@pf.example.com", "555 500 6000", "cy@pf.example.com");
         foreach (int i in Enumerable.Range(1, 60))
         {
             Sql("INSERT INTO many VALUES (@p0)", "user" + i + "@many.example.com");
@@ -114,6 +116,16 @@ public class DatabaseTests : IDisposable
         Assert.True(Ui.Get<ToolStripItem>(this.form, "buttonItem14").Visible && Ui.Get<ToolStripItem>(this.form, "buttonItem15").Visible);
         Ui.Get<ToolStripItem>(this.form, "buttonItem15").PerformClick();
         Assert.Equal(csv, Application.OpenForms.OfType<Form2>().Last().sb.ToString());
+    }
+
+    [Fact]
+    public void EmailsFoundAfterTheirPhonesReachTheirRows()
+    {
+        Waiting.Install(this.form);
+        this.ExtractMySql("extractor_tests", "extractor", "phonefirst");
+        string[] rows = { "1,ann@pf.example.com,555 100 2000", "2,bob@pf.example.com,555 300 4000", "3,cy@pf.example.com,555 500 6000" };
+        Assert.Equal(rows, this.Grid().Select(r => string.Join(",", r)));
+        Assert.Equal("No,Email,Phone\r\n" + string.Join("\r\n", rows) + "\r\n", Application.OpenForms.OfType<Form2>().Single().sb.ToString());
     }
 
     [Fact]
