@@ -987,8 +987,9 @@ namespace design
             // the last bckd rows before the new-row line.
             for (int ff = 0; ff < this.bckd; ff++)
             {
-                this.dataGridViewX4.Rows[this.dataGridViewX4.Rows.Count - 1 - this.bckd + ff].Cells[1].Value = emaildb[ff];
-                this.dataGridViewX4.Rows[this.dataGridViewX4.Rows.Count - 1 - this.bckd + ff].Cells[2].Value = phdb[ff];
+                DataGridViewRow row = this.dataGridViewX4.Rows[this.dataGridViewX4.Rows.Count - 1 - this.bckd + ff];
+                row.Cells[1].Value = emaildb[ff];
+                row.Cells[2].Value = phdb[ff];
             }
             // Export from the database grid works only while dexp is true. It is set just for
             // these prompts, and PerformClick runs the export synchronously before dexp goes back
