@@ -81,6 +81,9 @@ public class KeywordTests : IDisposable
 
     public KeywordTests()
     {
+        // The search asks the engines four URLs at a time on the thread pool and waits for each four. After
+        // the other tests' workers, a pool that adds its threads slowly made it outlast Ui.Run's minute.
+        ThreadPool.SetMinThreads(16, 16);
         Directory.CreateDirectory(this.pages);
         this.form.Show();
     }
