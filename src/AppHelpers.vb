@@ -589,7 +589,7 @@ Friend Module AppHelpers
                         ' The first row with the name supplies both the code and FAllowEdit.
                         FieldRows = ClassFieldTable.Select("FName='" & TheFieldName & "'")
                         If FieldRows.Length > 0 Then
-                            ExpressionText = Replace(ExpressionText, TheFieldName, CType(FieldRows(0)("FCode"), String))
+                            ExpressionText = Replace(ExpressionText, "[" & TheFieldName & "]", "[" & CType(FieldRows(0)("FCode"), String) & "]")
                             AllowEdit = CType(FieldRows(0)("FAllowEdit"), Boolean)
                             If AllowEdit Then
                                 ActivePassiveTable("Active") = ActivePassiveTable("Active") & "[" & FieldRows(0)("FCode") & "],"

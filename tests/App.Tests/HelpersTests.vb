@@ -49,7 +49,10 @@ Public Class HelpersTests
         AddField(ds, "H1", "数量", "SL", True)
         AddField(ds, "H1", "单价", "DJ", False)
         AddField(ds, "E1", "金额", "JE", False)
+        AddField(ds, "H1", "总数量", "ZSL", True)
         Assert.Equal("Active|[SL]|Calc|[SL]*[DJ];All|[DJ]|Calc|[SL]*[DJ]", AppHelpers.BuildFieldExpression(ds, "[数量] * [单价]"))
+        ' A name inside another name is replaced only where it stands alone in brackets.
+        Assert.Equal("Active|[SL],[ZSL]|Calc|[SL]+[ZSL]", AppHelpers.BuildFieldExpression(ds, "[数量]+[总数量]"))
         Assert.Equal("Active|[SL]|Fun|IIF([SL]>[DJ],1,0);All|[DJ]|Fun|IIF([SL]>[DJ],1,0)", AppHelpers.BuildFieldExpression(ds, "IIF{[数量]>[单价],1,0}"))
         Assert.Equal("All|{Bill_X_Entry_1}.[JE]|SUM|{Bill_X_Entry_1}.[JE]", AppHelpers.BuildFieldExpression(ds, "sum{[分录_1].[金额]}"))
         Assert.Equal("", AppHelpers.BuildFieldExpression(ds, " "))
