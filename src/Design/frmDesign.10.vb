@@ -144,12 +144,17 @@ Namespace Design
 							sameRowFields = _dataSet.Tables("S_ClassField").Select("S_Class='" & fieldView("S_Class") & "' And FCode='" & Replace(nFName, "'", "''") & "' and FGuid<>'" & fieldView("FGuid") & "'")
 							' The counter is kept in S_Ini under the key "<S_Class>_<code>". For
 							' example, if the stored value is 0, "je" becomes "je_1", and the next
-							' clash becomes "je_2".
+							' clash becomes "je_2". A field numbered so in an earlier publish keeps
+							' its code.
 							If sameRowFields.Length > 0 Then '如果在当前行中已经有重复的字段，则给名称加一个序号
 								Dim tmpIndex As Integer
-								tmpIndex = BillLayoutSerializer.ReadIniValue(_dataSet.Tables("S_Ini"), "SameFieldName", fieldView("S_Class") & "_" & nFName, 0) + 1
-								BillLayoutSerializer.WriteIniValue(_dataSet.Tables("S_ini"), "SameFieldName", fieldView("S_Class") & "_" & nFName, tmpIndex)
-								nFName = nFName & "_" & tmpIndex.ToString
+								If Microsoft.VisualBasic.Left(AppHelpers.ToStringOrEmpty(fieldView("FCode")), Len(nFName) + 1) = nFName & "_" Then
+									nFName = fieldView("FCode")
+								Else
+									tmpIndex = BillLayoutSerializer.ReadIniValue(_dataSet.Tables("S_Ini"), "SameFieldName", fieldView("S_Class") & "_" & nFName, 0) + 1
+									BillLayoutSerializer.WriteIniValue(_dataSet.Tables("S_ini"), "SameFieldName", fieldView("S_Class") & "_" & nFName, tmpIndex)
+									nFName = nFName & "_" & tmpIndex.ToString
+								End If
 							End If
 							fieldView.BeginEdit()
 							fieldView("FCode") = nFName

@@ -398,6 +398,24 @@ Public Class DesignerTests
     End Sub
 
     <Fact>
+    Public Sub PublishingAgainKeepsTheNumberedCodeOfAFieldWhoseNameReadsAsAnother()
+        Start()
+        Dim box As TextBox = CType(Field(frm, "F4TextBox"), TextBox)
+        For Each name As String In {"金额", "今额"}
+            AddElement("TextBox", New Rectangle(10, 10 + 40 * Tables.Count, 40, 20))
+            F4Row("字段名")
+            Raise(box, "OnKeyPress", New KeyPressEventArgs(name(0)))
+            box.Text = name
+        Next
+        Reply(DialogResult.OK)
+        Tool("Issuance")
+        Dim code As String = CStr(Data.Tables("S_ClassField").Select("FName='今额'")(0)("FCode"))
+        Reply(DialogResult.OK)
+        Tool("Issuance")
+        Assert.Equal(code, Data.Tables("S_ClassField").Select("FName='今额'")(0)("FCode"))
+    End Sub
+
+    <Fact>
     Public Sub PageSetupTurnsThePage()
         Start()
         answers.Enqueue(
