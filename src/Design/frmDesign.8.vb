@@ -74,12 +74,14 @@ Partial Public Class frmDesign
                 Case "格式"
                     F4ComboBox.Items.Clear()
                     F4ComboBox.Location = New Point(F4Grid.GetCellBounds(nRowIndex, 1).X, F4Grid.GetCellBounds(nRowIndex, 1).Y - 1)
-                    Dim fid As String = Tables.ActiveControl.TableCols(1).FieldID
+                    ' A ColsBox binds its field through its first row, other tables through their
+                    ' first column.
+                    Dim controlTag As Hashtable = CType(Tables.ActiveControl.Tag, Hashtable)
+                    Dim fid As String = IIf(controlTag("ControlType") = "ColsBox", Tables.ActiveControl.TableRows(1).FieldID, Tables.ActiveControl.TableCols(1).FieldID)
                     dr = _dataSet.Tables("S_ClassField").Select("FGuid='" & fid & "'")
                     ' When no field row matches, the list is left empty and the visibility of both
                     ' editors stays as it was.
                     If dr.Length > 0 Then
-                        Dim controlTag As Hashtable = CType(Tables.ActiveControl.Tag, Hashtable)
                         ' A ColsBox offers only the Whole set of formats; every other control
                         ' offers All.
                         fm = CType(IIf(controlTag("ControlType") = "ColsBox", EnumFormat.Whole, EnumFormat.All), EnumFormat)

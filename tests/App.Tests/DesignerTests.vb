@@ -231,6 +231,19 @@ Public Class DesignerTests
     End Sub
 
     <Fact>
+    Public Sub FormatListFollowsTheFieldOfTheSelectedColsBox()
+        Start()
+        Dim box As BillControls.Table = AddElement("ColsBox", New Rectangle(20, 20, 100, 30))
+        Data.Tables("S_ClassField").Select("FGuid='" & box.TableRows(1).FieldID & "'")(0)("FFieldType") = 4
+        ' The grid keeps the rows of the text box added last while the band selects the box.
+        AddElement("TextBox", New Rectangle(20, 100, 50, 30))
+        SelectAround(New Rectangle(10, 10, 120, 50))
+        Assert.Same(box, Tables.ActiveControl)
+        F4Row("格式")
+        Assert.Contains("YYYY-MM-DD", CType(Field(frm, "F4ComboBox"), ComboBox).Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
     Public Sub RowColumnDialogAddsAColumnWithItsOwnField()
         Start()
         Dim t As BillControls.Table = AddElement("Table", New Rectangle(20, 20, 200, 60))
