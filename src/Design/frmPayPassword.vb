@@ -29,7 +29,7 @@ Namespace Design
                 da.Fill(dt)
                 dt.TableName = "C_PayPassword"
                 FillCmb()
-            Catch ex As Exception
+            Catch ex As SqliteException
                 ' A failed read is taken to mean the table does not exist yet. Field is the
                 ' primary key, so there is one row per element plus the PayPassword row.
                 Parentcn.ExecuteNonQuerys("Create Table C_PayPassword(Field Text(30) Primary Key,BandingFGuid Text(36))")
@@ -154,18 +154,19 @@ Namespace Design
                 Select Case fs(i)
                     Case "Acct"
                         Bandings.RowFilter = "Field='Acct'"
-                        ' FindString matches by prefix and returns -1 when nothing matches, which
-                        ' leaves the combo with no selection.
-                        cmbAcct.SelectedIndex = cmbAcct.FindString(Trim(Bandings(0).Item("FName")))
+                        ' FindStringExact matches the whole name and returns -1 when nothing
+                        ' matches, which leaves the combo with no selection. A field since removed
+                        ' from the template joins no name and reads as "".
+                        cmbAcct.SelectedIndex = cmbAcct.FindStringExact(Trim(Bandings(0).Item("FName") & ""))
                     Case "Date"
                         Bandings.RowFilter = "Field='Date'"
-                        cmbDate.SelectedIndex = cmbDate.FindString(Trim(Bandings(0).Item("FName")))
+                        cmbDate.SelectedIndex = cmbDate.FindStringExact(Trim(Bandings(0).Item("FName") & ""))
                     Case "Money"
                         Bandings.RowFilter = "Field='Money'"
-                        cmbMoney.SelectedIndex = cmbMoney.FindString(Trim(Bandings(0).Item("FName")))
+                        cmbMoney.SelectedIndex = cmbMoney.FindStringExact(Trim(Bandings(0).Item("FName") & ""))
                     Case "Number"
                         Bandings.RowFilter = "Field='Number'"
-                        cmbNumber.SelectedIndex = cmbNumber.FindString(Trim(Bandings(0).Item("FName")))
+                        cmbNumber.SelectedIndex = cmbNumber.FindStringExact(Trim(Bandings(0).Item("FName") & ""))
                     Case "BillType"
                         Bandings.RowFilter = "Field='BillType'"
                         cmbBillType.SelectedIndex = CInt(Bandings(0)("BandingFGuid"))

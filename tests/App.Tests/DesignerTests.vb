@@ -308,6 +308,8 @@ Public Class DesignerTests
         For i As Integer = 1 To 3
             AddElement("TextBox", New Rectangle(10, 80 + 30 * i, 40, 20))
         Next
+        ' Listed first, the element's own field has a name that starts with the money field's.
+        Data.Tables("S_ClassField").Select("FName='字段1'")(0)("FName") = "字段40"
         Dim names As New List(Of String)
         For Each r As DataRow In Data.Tables("S_ClassField").Select("FIsSystem=0", "FName")
             names.Add(CStr(r("FName")))
@@ -346,6 +348,16 @@ Public Class DesignerTests
                 d.btnCancel.PerformClick()
             End Sub)
         Assert.Equal({names(3), names(1), names(2), names(0), "2"}, shown)
+        ' With the number's field removed from the template, the other settings still read back.
+        Data.Tables("S_ClassField").Select("FName='" & names(0) & "'")(0).Delete()
+        Reply(DialogResult.OK)
+        Tool("Save")
+        openSettings(
+            Sub(d)
+                shown = {d.cmbAcct.Text, d.cmbDate.Text, d.cmbMoney.Text, d.cmbNumber.Text, CStr(d.cmbBillType.SelectedIndex)}
+                d.btnCancel.PerformClick()
+            End Sub)
+        Assert.Equal({names(3), names(1), names(2), "", "2"}, shown)
     End Sub
 
     <Fact>
