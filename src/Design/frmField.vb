@@ -227,9 +227,9 @@ Public Class frmField
     Private Sub cmbField_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbField.TextChanged
         Try
 
-            ' Matches the name in any class, not only TableID, and uses the first hit. FieldID is
-            ' left unchanged here.
-            Dim drv() As DataRow = DataStore.Tables("S_ClassField").Select("FName='" & cmbField.Text.Replace("'", "''") & "'")
+            ' Matches the name among the fields of TableID and uses the first hit. FieldID is left
+            ' unchanged here.
+            Dim drv() As DataRow = DataStore.Tables("S_ClassField").Select("S_Class='" & TableID & "' and FName='" & cmbField.Text.Replace("'", "''") & "'")
             If drv.Length > 0 Then
                 Dim dr As DataRow = drv(0)
                 ' The value takes the list's Integer type: Mono matches it with Equals.
@@ -253,7 +253,7 @@ Public Class frmField
 
     Private Sub cmbField_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbField.SelectedValueChanged
         Try
-            Dim drv() As DataRow = DataStore.Tables("S_ClassField").Select("FName='" & cmbField.Text.Replace("'", "''") & "'")
+            Dim drv() As DataRow = DataStore.Tables("S_ClassField").Select("S_Class='" & TableID & "' and FName='" & cmbField.Text.Replace("'", "''") & "'")
             If drv.Length > 0 Then
                 Dim dr As DataRow = drv(0)
                 ' Picking an existing name from the list, unlike typing it, also switches FieldID

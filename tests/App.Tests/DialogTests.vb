@@ -101,17 +101,23 @@ Public Class DialogTests
         header("FGuid") = "C1"
         header("FName") = "单据头"
         ds.Tables("S_Class").Rows.Add(header)
+        ' Another class, earlier in the table, has a field of the same name.
+        BillLayoutSerializer.AddClassField(cn, ds, "E1", "Bill_X_Entry_1", "分录_1")
+        Dim other As Hashtable = BillLayoutSerializer.AddClassField(cn, ds, "E1", "Bill_X_Entry_1", "分录_1")
         BillLayoutSerializer.AddClassField(cn, ds, "C1", "Bill_X_Header", "单据头")
         Dim bound As Hashtable = BillLayoutSerializer.AddClassField(cn, ds, "C1", "Bill_X_Header", "单据头")
         Dim field1 As DataRow = fields.Select("FName='字段1'")(0)
         field1("FFieldType") = 2
         field1("FDefaultValue") = "7"
+        fields.Select("FGuid='" & other("FieldID") & "'")(0)("FName") = "字段1"
 
         Dim form As New Design.frmField With {.DataStore = ds, .DbConnection = cn, .TableID = "C1", .TableName = "Bill_X_Header",
             .TableCaption = "单据头", .FieldID = bound("FieldID"), .FieldCaption = bound("FieldCaption")}
         WhenShown(Of Design.frmField)(
             Sub(f)
                 Raise(f, "OnActivated")
+                Assert.Equal({"字段1", "2", "7"}, {f.cmbField.Text, CStr(f.cmbFieldType.SelectedValue), f.txtDefaultValue.Text})
+                f.cmbField.SelectedIndex = 0
                 Assert.Equal({"字段1", "2", "7"}, {f.cmbField.Text, CStr(f.cmbFieldType.SelectedValue), f.txtDefaultValue.Text})
                 f.cmbField.Text = "单价"
                 f.cmbFieldType.SelectedValue = 3
@@ -130,6 +136,6 @@ Public Class DialogTests
         Assert.Equal("单价", form.FieldCaption)
         Dim saved As DataRow = fields.Select("FGuid='" & form.FieldID & "'")(0)
         Assert.Equal({"C1", "单价", "3", "0", "[数量]*[金额]"}, {saved("S_Class"), saved("FName"), saved("FFieldType").ToString(), saved("FDefaultValue"), saved("FExpressions")})
-        Assert.Equal(1, fields.Select("FName='字段1'").Length)
+        Assert.Equal(1, fields.Select("S_Class='C1' And FName='字段1'").Length)
     End Sub
 End Class
