@@ -86,10 +86,12 @@ Partial Public Class frmDesign
         ' 处理表格移动鼠标释放事件
         If Me.IsEditing Then
             p1 = New Point()
-            p1 = Me.pnlBack.PointToClient(Control.MousePosition)
+            p1 = Me.pctBack.PointToClient(Control.MousePosition)
             p1.Offset(Me.PanOffsetX, Me.PanOffsetY)
             If p1.X < 0 Then p1.X = 0
             If p1.Y < 0 Then p1.Y = 0
+            ' A table dragged past the left or top edge is put back on the page.
+            c1.Location = p1
             ' This is how far the dragged table moved since mouse down, measured from Shape, which
             ' was parked at its start position. For example, Shape at (40,40) and the table now at
             ' (70,50) moves every other selected table by (30,10).
