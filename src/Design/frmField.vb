@@ -29,10 +29,10 @@ Public Class frmField
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' Ok becomes True even when SaveField changed nothing, such as on an empty name or a
-        ' caught error.
-        SaveField()
+        ' Ok becomes True even when SaveField changed nothing, such as on an empty name; a caught
+        ' error sets it back to False, so the caller keeps its binding.
         Ok = True
+        SaveField()
         ' Closing a dialog shown with ShowDialog does not dispose it, so the caller can still read
         ' the results; after Hide, Mono leaves the designer window disabled.
         Me.Close()
@@ -218,6 +218,7 @@ Public Class frmField
             Next
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
+            Ok = False
         End Try
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
