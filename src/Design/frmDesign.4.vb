@@ -198,7 +198,7 @@ Partial Public Class frmDesign
                 .Add("Edit", "编辑(&E)")
                 .Add("Copy", "拷贝(&C)") : CType(.Item("Copy"), System.Windows.Forms.MenuItem).Shortcut = Shortcut.CtrlC
                 .Add("Cut", "剪切(&T)") : CType(.Item("Cut"), System.Windows.Forms.MenuItem).Shortcut = Shortcut.CtrlX
-                .Add("Post", "粘贴(&P)") : CType(.Item("Post"), System.Windows.Forms.MenuItem).Shortcut = Shortcut.CtrlP
+                .Add("Post", "粘贴(&P)") : CType(.Item("Post"), System.Windows.Forms.MenuItem).Shortcut = Shortcut.CtrlV
                 .Add("Del", "删除(&D)") : CType(.Item("Del"), System.Windows.Forms.MenuItem).Shortcut = Shortcut.Del
                 .Add("All", "全选(&A)") : CType(.Item("All"), System.Windows.Forms.MenuItem).Shortcut = Shortcut.CtrlA
                 With CType(.Item("Edit"), System.Windows.Forms.Menu).MenuItems
