@@ -153,9 +153,9 @@ Partial Public Class frmDesign
     End Sub
 
     ''' <summary>
-    ''' True only when one of rect2's four corners lies within rect1, edges included. Right is Left
-    ''' + Width, so with rect1 at Left 0, Width 10 and rect2 starting at Left 10, rect2 still counts
-    ''' as touching.
+    ''' True when rect1 and rect2 share any point, edges included: a corner of rect2 within rect1,
+    ''' or rect1 inside or across rect2. Right is Left + Width, so with rect1 at Left 0, Width 10
+    ''' and rect2 starting at Left 10, rect2 still counts as touching.
     ''' </summary>
     Private Function RectanglesOverlap(ByVal rect1 As Rectangle, ByVal rect2 As Rectangle) As Boolean
         Dim overlap As Boolean
@@ -177,6 +177,8 @@ Partial Public Class frmDesign
             ElseIf right2 >= left1 And right2 <= right1 And (bottom2 >= top1 And bottom2 <= bottom1) Then
                 overlap = True
             ElseIf right2 >= left1 And right2 <= right1 And (top2 >= top1 And top2 <= bottom1) Then
+                overlap = True
+            ElseIf left2 <= right1 And right2 >= left1 And top2 <= bottom1 And bottom2 >= top1 Then
                 overlap = True
             End If
         Catch ex As Exception
