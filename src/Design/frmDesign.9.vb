@@ -175,8 +175,8 @@ Partial Public Class frmDesign
         End Select
     End Sub
     ''' <summary>
-    ''' Returns True when the caller may go on closing and False only on Cancel. If SaveBill or
-    ''' anything else throws, the empty catch leaves the result False, so closing stops.
+    ''' Returns True when the caller may go on closing. It is False on Cancel, when the chosen save
+    ''' fails, and when anything else throws, which is shown; closing then stops.
     ''' </summary>
     Private Function ConfirmSaveChanges() As Boolean
         Dim rslt As Microsoft.VisualBasic.MsgBoxResult
@@ -198,8 +198,12 @@ Partial Public Class frmDesign
             End If
             rslt = MsgBox("是否保存本次的修改?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, BillLayoutSerializer.PromptCaption)
             If rslt = MsgBoxResult.Yes Then
-                ' Saving happens before the dataset is disposed.
-                SaveBill()
+                ' Saving happens before the dataset is disposed; a failed save is reported as the
+                ' Save command reports it and keeps the dataset and the designer open.
+                If SaveBill() = False Then
+                    MsgBox("保存失败", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
+                    Exit Function
+                End If
 
                 If Not Me._dataSet Is Nothing Then
 
@@ -224,7 +228,7 @@ Partial Public Class frmDesign
                 ConfirmSaveChanges = True
             End If
         Catch ex As Exception
-
+            AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         End Try
 
     End Function
