@@ -211,7 +211,6 @@ Friend Module AppHelpers
         items.Add("")
 
         If formatType = Design.EnumFormat.All Or formatType = Design.EnumFormat.Whole Then
-            items.Add("")
             items.Add("0")
             items.Add("0.0")
             items.Add("0.00")
@@ -308,7 +307,7 @@ Friend Module AppHelpers
             items.Add("YY-M-D")
 
             items.Add("YYYY年MM月DD日")
-            items.Add("YYYY年MM月DD日")
+            items.Add("YY年MM月DD日")
             items.Add("YYYY年M月D日")
             items.Add("YY年M月D日")
 
@@ -429,12 +428,12 @@ Friend Module AppHelpers
                                         DataRowClass = classDataSet.Tables("S_ClassField").Select("S_Class='" & ClassGuid & "' and FName='" & FieldName & "'")
 
                                         ' Entries take the form {ClassCode}.[FieldCode] because
-                                        ' the dependent field sits in another class. This branch
-                                        ' appends without looking for an existing entry.
+                                        ' the dependent field sits in another class. An entry
+                                        ' already there is not appended again.
                                         For a As Integer = 0 To DataRowClass.Length - 1
                                             If ToStringOrEmpty(DataRowClass(a)("FRelationFields")) = "" Then
                                                 DataRowClass(a)("FRelationFields") = "{" & ClassCode & "}.[" & fieldRow("FCode") & "]"
-                                            Else
+                                            ElseIf InStr(CType(DataRowClass(a)("FRelationFields"), String), "{" & ClassCode & "}.[" & fieldRow("FCode") & "]") = 0 Then
                                                 DataRowClass(a)("FRelationFields") = DataRowClass(a)("FRelationFields") & ",{" & ClassCode & "}.[" & fieldRow("FCode") & "]"
                                             End If
                                         Next
