@@ -207,6 +207,7 @@ Friend Module BillLayoutSerializer
         For tpA = 0 To tempFF.Length - 1
             combo.Items.Add(tempFF(tpA).Name)
         Next
+        tpInstalledFontCollection.Dispose()
     End Sub
 
     Public Function AddClassField(ByVal conn As CommonClass.Connection, ByVal ds As DataSet, _

@@ -142,6 +142,9 @@ Namespace Design
                 cmbBillType.SelectedIndex = 0
                 InitCmb()
                 Exit Sub
+            Finally
+                ' The connection made for the adapter is released on every path.
+                da.SelectCommand.Connection.Dispose()
             End Try
             If dtTemp.Rows.Count = 0 Then
                 cmbBillType.SelectedIndex = 0
