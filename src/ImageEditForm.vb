@@ -223,10 +223,8 @@ Friend Class ImageEditForm
             If myPic IsNot Nothing Then
                 myPic.Dispose()
             End If
-            ' The snapshot must be copied before the next line disposes the displayed image. It
-            ' doubles as the undo image, so a crop can be undone once.
+            ' The snapshot doubles as the undo image, so a crop can be undone once.
             myPic = New Bitmap(Me.pcb.Image)
-            Me.pcb.Image.Dispose()
             Select Case navigate
                 Case Level.One
                     ' Guide coordinates are used as image pixels. This holds only because pcb is
@@ -247,6 +245,9 @@ Friend Class ImageEditForm
             DestRec = New Rectangle(0, 0, DestBit.Width, DestBit.Height)
             Dim g As Graphics = Graphics.FromImage(DestBit)
             g.DrawImage(myPic, DestRec, DestSelectRec, GraphicsUnit.Pixel)
+            ' The shown image is disposed only once its replacement is made, so a failed crop
+            ' leaves it shown.
+            Me.pcb.Image.Dispose()
             pcb.Image = DestBit
             pcb.Size = pcb.Image.Size
             Call CalSize() '计算图片大小

@@ -2,17 +2,19 @@
 <Collection("WinForms")>
 Public Class DialogTests
 
-    ' Runs act on the first shown form of type T once the modal loop is running, and closes the
-    ' form if act throws; the exception is rethrown by Rethrow after ShowDialog returns.
+    ' Runs act on the first shown form of type T not yet acted on once the modal loop is running,
+    ' and closes the form if act throws; the exception is rethrown by Rethrow after ShowDialog returns.
     Private failure As Exception
+    Private ReadOnly actedOn As New List(Of Form)
 
     Private Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
-                    If TypeOf f Is T AndAlso f.Visible Then
+                    If TypeOf f Is T AndAlso f.Visible AndAlso Not actedOn.Contains(f) Then
                         timer.Stop()
+                        actedOn.Add(f)
                         Try
                             act(DirectCast(f, T))
                         Catch ex As Exception
@@ -24,6 +26,11 @@ Public Class DialogTests
                 Next
             End Sub
         timer.Start()
+    End Sub
+
+    ' An exception in the modal loop, such as a paint that fails, is a failure too.
+    Public Sub New()
+        AddHandler Application.ThreadException, Sub(sender, e) failure = If(failure, e.Exception)
     End Sub
 
     Private Sub Rethrow()
@@ -60,6 +67,23 @@ Public Class DialogTests
                 f.btnRotate.PerformClick()
                 f.btnInit.PerformClick()
                 f.btnCancel.PerformClick()
+                f.btnOk.PerformClick()
+            End Sub)
+        Dim result As Image = Design.EditImagefun.ImageEdit(New Bitmap(100, 50))
+        Rethrow()
+        Assert.Equal(New Size(100, 50), result.Size)
+    End Sub
+
+    <Fact>
+    Public Sub ImageEditCutAtTheEdgeKeepsThePicture()
+        WhenShown(Of ImageEditForm)(
+            Sub(f)
+                f.BottomCut.Checked = True
+                f.labSelect.Top = 0
+                Raise(f.labSelect, "OnClick")
+                ' The failed cut's message is closed.
+                WhenShown(Of Form)(Sub(message) message.Close())
+                Raise(f.pcb, "OnDoubleClick")
                 f.btnOk.PerformClick()
             End Sub)
         Dim result As Image = Design.EditImagefun.ImageEdit(New Bitmap(100, 50))
