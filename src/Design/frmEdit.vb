@@ -212,11 +212,9 @@ Friend Class frmEdit
             If TempImage IsNot Nothing Then
                 TempImage.Dispose()
             End If
-            ' The picture before the cut is copied into TempImage before pcb.Image is disposed.
-            ' DrawImage below reads from this copy, and it is also the undo snapshot.
+            ' The picture before the cut is copied into TempImage. DrawImage below reads from this
+            ' copy, and it is also the undo snapshot.
             TempImage = New Bitmap(pcb.Image)
-
-            pcb.Image.Dispose()
 
             Dim tmpDestImage As Bitmap = Nothing
             Dim tmpSrcRect As Rectangle
@@ -245,11 +243,15 @@ Friend Class frmEdit
             ' copied without scaling.
             g.DrawImage(TempImage, tmpDestRect, tmpSrcRect, GraphicsUnit.Pixel)
 
+            ' The shown picture is disposed only once its replacement is made, so a failed cut
+            ' leaves it shown.
+            pcb.Image.Dispose()
             pcb.Image = tmpDestImage
             pcb.Size = pcb.Image.Size
             Call ShowMsg()
             Return tmpDestImage
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             Return Nothing
         End Try
     End Function
