@@ -167,8 +167,6 @@ Partial Public Class frmDesign
                     End If
                 End If
             End If
-            If Not mDataReader Is Nothing Then mDataReader.Close()
-            If Not mConnect Is Nothing Then mConnect.Close()
 DrawPage:
             ImgX = Nothing : g = Nothing
             System.GC.Collect()
@@ -183,6 +181,9 @@ DrawPage:
         Finally
             ' The status text is cleared on both success and error.
             DesignBill.StatusMessagePanel.Text = ""
+            ' Closed here also after the jump to DrawPage or an error.
+            If Not mDataReader Is Nothing Then mDataReader.Close()
+            If Not mConnect Is Nothing Then mConnect.Close()
         End Try
     End Sub
     Private Sub AddPage2()

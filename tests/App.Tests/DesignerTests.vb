@@ -289,6 +289,22 @@ Public Class DesignerTests
     End Sub
 
     <Fact>
+    Public Sub BillWhosePageBackgroundFailsToLoadIsStillSaved()
+        Start()
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Dim file As String = frm.FileName
+        frm.Close()
+        ' Stored bytes that are no picture: loading the page shows the error.
+        Assert.Equal(1, New CommonClass.Connection(file).ExecuteNonQuerys("Update BackImage Set BackImage=X'00'"))
+        Start(file)
+        AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Assert.Equal(1, Query(file, "Select * From S_Controls").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub PayPasswordSettingsAreMadeByDoubleClickSavedAndReadBack()
         Start()
         AddElement("PayPassword", New Rectangle(10, 50, 40, 20))
