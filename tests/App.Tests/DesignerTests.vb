@@ -373,6 +373,7 @@ Public Class DesignerTests
         Tool("Save")
         Assert.Equal(1, Query(frm.FileName, "Select * From S_Pages").Rows.Count)
         Assert.Equal(0, Query(frm.FileName, "Select * From S_Controls").Rows.Count)
+        Assert.Equal(1, Query(frm.FileName, "Select * From BackImage").Rows.Count)
         Reply(DialogResult.OK)
         Tool("PageDel")
         Assert.Equal(1, Data.Tables("S_Pages").Select().Length)
