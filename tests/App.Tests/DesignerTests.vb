@@ -427,6 +427,8 @@ Public Class DesignerTests
         Tool("PageSet")
         Assert.Equal(2, CInt(Data.Tables("S_Pages").Rows(0)("FOrientation")))
         Assert.Equal(New Size(1123, 794), frm.pctBack.Size)
+        ' The rulers follow the page, 24 pixels longer.
+        Assert.Equal({1147, 818}, {frm.HRuler.Width, frm.VRuler.Height})
     End Sub
 
     <Fact>
