@@ -94,11 +94,14 @@ Partial Public Class frmDesign
                         0, _
                         fWZWidth, _
                         fWZHeight)
+                    ImgSource.Dispose()
+                    g.Dispose()
                     g = Graphics.FromImage(_backBitmap)
                     g.DrawImage(ImgX, _
                         0, _
                         0 _
                         )
+                    g.Dispose()
                     ' The saved image is the rescaled file image at its own size. The page bitmap
                     ' keeps the page size, so anything beyond it is cut off on screen.
                     SaveBackgroundImage(A_0, ImgX)
@@ -153,11 +156,14 @@ Partial Public Class frmDesign
                                 0, _
                                 fWZWidth, _
                                 fWZHeight)
+                            ImgSource.Dispose()
+                            g.Dispose()
                             g = Graphics.FromImage(_backBitmap)
                             g.DrawImage(ImgX, _
                                 0, _
                                 0 _
                                 )
+                            g.Dispose()
                             SaveBackgroundImage(A_0, ImgX)
                             GoTo DrawPage
                         Else
