@@ -44,6 +44,8 @@ Partial Public Class frmDesign
                 _backImage = New Bitmap(AutoWidth, AutoHeight)
                 tt = Graphics.FromImage(_backImage)
                 tt.DrawImage(tmpImage, 0, 0, AutoWidth, AutoHeight)
+                tmpImage.Dispose()
+                tt.Dispose()
                 tt = Graphics.FromImage(_backBitmap)
                 ' The page area is cleared to white first so a previous background does not show
                 ' where the new image is smaller; the image is then drawn at its 96-dpi size from
@@ -116,6 +118,9 @@ Partial Public Class frmDesign
             End If
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
+        Finally
+            If Not tdr Is Nothing Then tdr.Close()
+            If Not tcn Is Nothing Then tcn.Close()
         End Try
 
     End Sub
