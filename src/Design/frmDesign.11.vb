@@ -221,8 +221,9 @@ Partial Public Class frmDesign
                     Gp = Graphics.FromImage(pctBack.Image)
                     ' The picture is cleared to white first so that the earlier background does
                     ' not show around or through the new image.
-                    Gp.FillRectangle(New SolidBrush(Color.White), 0, 0, pctBack.Width, pctBack.Height)
+                    Gp.FillRectangle(Brushes.White, 0, 0, pctBack.Width, pctBack.Height)
                     Gp.DrawImage(_backImage, 0, 0)
+                    Gp.Dispose()
                     ' _backBitmap refers to the same image object shown in pctBack.
                     _backBitmap = pctBack.Image
                     pctBack.Refresh()
