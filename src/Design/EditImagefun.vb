@@ -6,7 +6,9 @@ Public Module EditImagefun
         Try
             If img Is Nothing Then Return Nothing
             Dim editForm As New ImageEditForm(img)
-            If editForm.ShowDialog() = DialogResult.OK Then
+            Dim result As DialogResult = editForm.ShowDialog()
+            editForm.Dispose()
+            If result = DialogResult.OK Then
                 ' Only an OK result uses CachedImage, and if it is Nothing the original comes
                 ' back.
                 If CachedImage Is Nothing Then
@@ -46,7 +48,7 @@ Public Module EditImagefun
             End If
             Return source
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
     Private Function RotateFirstQuadrant(ByVal source As Image, ByVal angle As Single) As Image
@@ -65,6 +67,7 @@ Public Module EditImagefun
         g.TranslateTransform(source.Height * Math.Sin(radians), 0)
         g.RotateTransform(angle)
         g.DrawImage(source, New Rectangle(0, 0, source.Width, source.Height))
+        g.Dispose()
         Return o
     End Function
     Private Function RotateSecondQuadrant(ByVal source As Image, ByVal angle As Single) As Image
@@ -79,6 +82,7 @@ Public Module EditImagefun
         g.TranslateTransform(newWidth, source.Height * Math.Sin(radians))
         g.RotateTransform(angle)
         g.DrawImage(source, New Rectangle(0, 0, source.Width, source.Height))
+        g.Dispose()
         Return o
     End Function
     Private Function RotateThirdQuadrant(ByVal source As Image, ByVal angle As Single) As Image
@@ -92,6 +96,7 @@ Public Module EditImagefun
         g.TranslateTransform(source.Width * Math.Cos(radians), newHeight)
         g.RotateTransform(angle)
         g.DrawImage(source, New Rectangle(0, 0, source.Width, source.Height))
+        g.Dispose()
         Return o
     End Function
     Private Function RotateFourthQuadrant(ByVal source As Image, ByVal angle As Single) As Image
@@ -106,6 +111,7 @@ Public Module EditImagefun
         g.TranslateTransform(0, source.Width * Math.Cos(radians))
         g.RotateTransform(angle)
         g.DrawImage(source, New Rectangle(0, 0, source.Width, source.Height))
+        g.Dispose()
         Return o
     End Function
 End Module
