@@ -137,6 +137,7 @@ Friend Class frmEdit
         pcb.Image.Dispose()
         pcb.Image = New Bitmap(InitImage)
         pcb.Size = pcb.Image.Size
+        Call ShowMsg()
 
     End Sub
 
@@ -146,26 +147,28 @@ Friend Class frmEdit
         pcb.Image.Dispose()
         pcb.Image = New Bitmap(TempImage)
         pcb.Size = pcb.Image.Size
+        Call ShowMsg()
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim tmp As New Bitmap(pcb.Image)
-                ' The format comes from the last four characters of the name, not from the chosen
-                ' filter. ".jpeg" or any other ending falls to Case Else and nothing is saved.
-                Select Case sfd.FileName.Substring(sfd.FileName.Length - 4).ToLower
-                    Case ".jpg"
-                        tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
-                    Case ".gif"
-                        tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Gif)
-                    Case ".bmp"
-                        tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
-                    Case ".png"
-                        tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Png)
-                    Case Else
-                        MsgBox("不支持保存的图片格式!", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
-                End Select
+                Using tmp As New Bitmap(pcb.Image)
+                    ' The format comes from the last four characters of the name, not from the chosen
+                    ' filter. ".jpeg" or any other ending falls to Case Else and nothing is saved.
+                    Select Case sfd.FileName.Substring(sfd.FileName.Length - 4).ToLower
+                        Case ".jpg"
+                            tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        Case ".gif"
+                            tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Gif)
+                        Case ".bmp"
+                            tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
+                        Case ".png"
+                            tmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                        Case Else
+                            MsgBox("不支持保存的图片格式!", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
+                    End Select
+                End Using
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
@@ -242,6 +245,7 @@ Friend Class frmEdit
             ' Source and destination rectangles are the same size in pixels, so the region is
             ' copied without scaling.
             g.DrawImage(TempImage, tmpDestRect, tmpSrcRect, GraphicsUnit.Pixel)
+            g.Dispose()
 
             ' The shown picture is disposed only once its replacement is made, so a failed cut
             ' leaves it shown.
@@ -269,7 +273,7 @@ Friend Class frmEdit
                 e.Handled = IIf(InStr(txtDegree.Text, ".") > 0, True, False)
             End If
             If e.KeyChar = "-" Then
-                e.Handled = IIf(InStr(txtDegree.Text, "-") > 1, True, False)
+                e.Handled = IIf(InStr(txtDegree.Text, "-") > 0, True, False)
             End If
             If e.KeyChar = Chr(13) Then
                 ' Enter rotates at once. The handler does not use its arguments.
