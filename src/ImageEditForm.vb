@@ -85,23 +85,24 @@ Friend Class ImageEditForm
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             If Me.saveDlg.ShowDialog() = DialogResult.OK Then
-                Dim b As New Bitmap(pcb.Image)
-                Dim strPicType As String = saveDlg.FileName
-                ' Only the last four characters are compared. For example, "a.jpeg" yields "jpeg"
-                ' and falls to the unsupported message.
-                Dim SaveType As String = strPicType.Substring(strPicType.Length - 4).ToLower '返回图片扩展名
-                Select Case SaveType
-                    Case ".jpg"
-                        b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
-                    Case ".gif"
-                        b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Gif)
-                    Case ".bmp"
-                        b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
-                    Case ".png"
-                        b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Png)
-                    Case Else
-                        MsgBox("不支持保存的图片格式!", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
-                End Select
+                Using b As New Bitmap(pcb.Image)
+                    Dim strPicType As String = saveDlg.FileName
+                    ' Only the last four characters are compared. For example, "a.jpeg" yields "jpeg"
+                    ' and falls to the unsupported message.
+                    Dim SaveType As String = strPicType.Substring(strPicType.Length - 4).ToLower '返回图片扩展名
+                    Select Case SaveType
+                        Case ".jpg"
+                            b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        Case ".gif"
+                            b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Gif)
+                        Case ".bmp"
+                            b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
+                        Case ".png"
+                            b.Save(Me.saveDlg.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                        Case Else
+                            MsgBox("不支持保存的图片格式!", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
+                    End Select
+                End Using
             End If
         Catch exp As Exception
             MsgBox(exp.Message, MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
@@ -245,6 +246,7 @@ Friend Class ImageEditForm
             DestRec = New Rectangle(0, 0, DestBit.Width, DestBit.Height)
             Dim g As Graphics = Graphics.FromImage(DestBit)
             g.DrawImage(myPic, DestRec, DestSelectRec, GraphicsUnit.Pixel)
+            g.Dispose()
             ' The shown image is disposed only once its replacement is made, so a failed crop
             ' leaves it shown.
             Me.pcb.Image.Dispose()
