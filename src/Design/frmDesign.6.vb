@@ -94,11 +94,14 @@ Partial Public Class frmDesign
                         0, _
                         fWZWidth, _
                         fWZHeight)
+                    ImgSource.Dispose()
+                    g.Dispose()
                     g = Graphics.FromImage(_backBitmap)
                     g.DrawImage(ImgX, _
                         0, _
                         0 _
                         )
+                    g.Dispose()
                     ' The saved image is the rescaled file image at its own size. The page bitmap
                     ' keeps the page size, so anything beyond it is cut off on screen.
                     SaveBackgroundImage(A_0, ImgX)
@@ -153,11 +156,14 @@ Partial Public Class frmDesign
                                 0, _
                                 fWZWidth, _
                                 fWZHeight)
+                            ImgSource.Dispose()
+                            g.Dispose()
                             g = Graphics.FromImage(_backBitmap)
                             g.DrawImage(ImgX, _
                                 0, _
                                 0 _
                                 )
+                            g.Dispose()
                             SaveBackgroundImage(A_0, ImgX)
                             GoTo DrawPage
                         Else
@@ -167,8 +173,6 @@ Partial Public Class frmDesign
                     End If
                 End If
             End If
-            If Not mDataReader Is Nothing Then mDataReader.Close()
-            If Not mConnect Is Nothing Then mConnect.Close()
 DrawPage:
             ImgX = Nothing : g = Nothing
             System.GC.Collect()
@@ -183,6 +187,9 @@ DrawPage:
         Finally
             ' The status text is cleared on both success and error.
             DesignBill.StatusMessagePanel.Text = ""
+            ' Closed here also after the jump to DrawPage or an error.
+            If Not mDataReader Is Nothing Then mDataReader.Close()
+            If Not mConnect Is Nothing Then mConnect.Close()
         End Try
     End Sub
     Private Sub AddPage2()

@@ -302,6 +302,22 @@ Public Class DesignerTests
     End Sub
 
     <Fact>
+    Public Sub BillWhosePageBackgroundFailsToLoadIsStillSaved()
+        Start()
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Dim file As String = frm.FileName
+        frm.Close()
+        ' Stored bytes that are no picture: loading the page shows the error.
+        Assert.Equal(1, New CommonClass.Connection(file).ExecuteNonQuerys("Update BackImage Set BackImage=X'00'"))
+        Start(file)
+        AddElement("TextBox", New Rectangle(10, 10, 40, 20))
+        Reply(DialogResult.OK)
+        Tool("Save")
+        Assert.Equal(1, Query(file, "Select * From S_Controls").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub PayPasswordSettingsAreMadeByDoubleClickSavedAndReadBack()
         Start()
         AddElement("PayPassword", New Rectangle(10, 50, 40, 20))
@@ -382,6 +398,7 @@ Public Class DesignerTests
         Tool("Save")
         Assert.Equal(1, Query(frm.FileName, "Select * From S_Pages").Rows.Count)
         Assert.Equal(0, Query(frm.FileName, "Select * From S_Controls").Rows.Count)
+        Assert.Equal(1, Query(frm.FileName, "Select * From BackImage").Rows.Count)
         Reply(DialogResult.OK)
         Tool("PageDel")
         Assert.Equal(1, Data.Tables("S_Pages").Select().Length)
@@ -453,6 +470,8 @@ Public Class DesignerTests
         Tool("PageSet")
         Assert.Equal(2, CInt(Data.Tables("S_Pages").Rows(0)("FOrientation")))
         Assert.Equal(New Size(1123, 794), frm.pctBack.Size)
+        ' The rulers follow the page, 24 pixels longer.
+        Assert.Equal({1147, 818}, {frm.HRuler.Width, frm.VRuler.Height})
     End Sub
 
     <Fact>
