@@ -380,7 +380,7 @@ namespace design
 
 
                     string textboxvalue1 = textBoxX1.Text.ToString();
-                    if ((textboxvalue1.Contains(htp) == false))
+                    if ((textboxvalue1.Contains(htp) == false & textboxvalue1.Contains("https://") == false))
                     {
                         textboxvalue1 = htp + textboxvalue1;
                     }
@@ -464,7 +464,7 @@ namespace design
                             {
                                 string[] f = new String[50];
                                 ch = textBoxX1.Text;
-                                ch = textboxvalue1.Remove(0, 7);
+                                ch = textboxvalue1.Remove(0, textboxvalue1.IndexOf("://") + 3);
 
                                 int h = ch.IndexOf('/');
                                 if ((h > 0))

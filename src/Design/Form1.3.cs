@@ -68,9 +68,9 @@ namespace design
                     try
                     {
                         url = listBox4.Items[i].ToString();
-                        // The prefix is added when htp appears nowhere in the entry, not only when
-                        // it is missing from the start.
-                        if (url.Contains(htp) == false)
+                        // The prefix is added when neither htp nor https:// appears anywhere in the
+                        // entry, not only when it is missing from the start.
+                        if (url.Contains(htp) == false && url.Contains("https://") == false)
                             url = htp + url;
                         // fg must be set before ReportProgress because ProgressChanged copies fg
                         // into the status label.

@@ -198,6 +198,34 @@ public class Form1Tests : IDisposable
     }
 
     [Fact]
+    public void SiteGivenWithTheSecureSchemeIsFetchedFromThatAddress()
+    {
+        var secure = new System.Net.Sockets.TcpListener(IPAddress.Loopback, 0);
+        secure.Start();
+        int first = -1;
+        new Thread(() =>
+        {
+            try
+            {
+                using (var client = secure.AcceptTcpClient())
+                {
+                    first = client.GetStream().ReadByte();
+                }
+            }
+            catch (Exception)
+            {
+            }
+        }) { IsBackground = true }.Start();
+        Open("ribbonTabItem1");
+        C<TextBox>("textBoxX1").Text = "https://127.0.0.1:" + ((IPEndPoint)secure.LocalEndpoint).Port + "/";
+        Crawl(DialogResult.OK);
+        secure.Stop();
+
+        // 0x16 opens a TLS handshake: the crawl asked the site itself, over TLS.
+        Assert.Equal(0x16, first);
+    }
+
+    [Fact]
     public void PauseHoldsTheCrawlResumeGoesOnAndStopClearsIt()
     {
         pages[""] = "start@shop.test\n" + string.Concat(Enumerable.Range(1, 8).Select(i => Link("p" + i)));
