@@ -44,8 +44,11 @@ namespace design
                 {
                     // Per-site reset. gurlcount and bck1 must be zeroed together because
                     // ProgressChanged adds rows for gurl, maill and ph from bck1 up to gurlcount.
+                    // The empty Invoke returns once the UI thread has handled the progress reports
+                    // posted before it, so the previous site's rows are in the grid first.
                     // Row numbers in gnm1 restart at 1 for each site, while the grid keeps earlier
                     // rows.
+                    Invoke((MethodInvoker)delegate { });
                     gnm1 = 0;
                     j = 0;
                     z = 0;

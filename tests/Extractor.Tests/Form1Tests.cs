@@ -149,9 +149,11 @@ public class Form1Tests : IDisposable
         return Application.OpenForms.OfType<Form2>().LastOrDefault();
     }
 
-    private void Crawl(DialogResult answer)
+    private void Crawl(DialogResult answer, int busy = 0)
     {
         C<Button>("buttonX1").PerformClick();
+        // The window stays busy for that many milliseconds after Start, handling no messages.
+        Thread.Sleep(busy);
         var worker = C<System.ComponentModel.BackgroundWorker>("backgroundWorker1");
         Until(() => !worker.IsBusy && C<Button>("buttonX1").Text == "Start", answer);
         Application.DoEvents();
@@ -195,6 +197,23 @@ public class Form1Tests : IDisposable
         Assert.Equal("user50@big.test", mails[50]);
         Assert.DoesNotContain("after", served);
         Assert.Equal(0, C<ListBox>("listBox4").Items.Count);
+    }
+
+    [Fact]
+    public void RowsOfEverySiteReachTheGridWhenTheWindowIsBusyMeanwhile()
+    {
+        foreach (string site in new[] { "a", "b", "c" })
+        {
+            pages[site] = "mail@" + site + ".test";
+        }
+        Open("ribbonTabItem1");
+        foreach (string site in new[] { "a", "b", "c" })
+        {
+            C<ListBox>("listBox4").Items.Add(root + site);
+        }
+        Crawl(DialogResult.No, 2000);
+
+        Assert.Equal(new[] { "mail@a.test", "mail@b.test", "mail@c.test" }, Column("dataGridViewX1", 2));
     }
 
     [Fact]
