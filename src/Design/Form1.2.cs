@@ -736,10 +736,10 @@ namespace design
                         int found = 0;
                         string linkurl = link.Value;
                         string subpath = "";
-                        // A match of r starts with "href=" plus a quote, 6 characters in all, and
-                        // they are removed here to leave the URL.
+                        // A match of r starts with "href=", with or without a quote, and ends with
+                        // the character after the URL. Its save group is the URL alone.
                         if (linkurl.StartsWith("href"))
-                            linkurl = linkurl.Remove(0, 6);
+                            linkurl = link.Groups["save"].Value;
                         if (flagmail == "expired")
                             break;
 
@@ -766,12 +766,17 @@ namespace design
                         // A relative link is one that x1 does not see as an absolute http(s) URL.
                         // Bare "#" and "/" are ignored, and so is every relative link found on
                         // pages whose URL contains "google".
+                        // Such a link is resolved against the page's address: "a.html" on
+                        // http://host/dir/page.html gives http://host/dir/a.html, "/a.html" gives
+                        // http://host/a.html.
                         if (!urlmatch.Success && !pageurl.Contains("google") && linkurl != "#" && linkurl != "/")
                         {
                             subpath = linkurl;
+                            Uri resolved;
                             if (subpath.EndsWith("/"))
                             {
-                                subpath = pageurl + subpath;
+                                if (Uri.TryCreate(new Uri(pageurl), subpath, out resolved))
+                                    linkurl = resolved.AbsoluteUri;
                             }
                             else if (ws > 0 || (ws == 0 && linkurl.Contains("contact")))
                             {
@@ -789,7 +794,8 @@ namespace design
                                 }
                                 if (found == 0)
                                 {
-                                    linkurl = pageurl + "/" + linkurl;
+                                    if (Uri.TryCreate(new Uri(pageurl), linkurl, out resolved))
+                                        linkurl = resolved.AbsoluteUri;
                                     suburls[u] = pageurl + " " + subpath;
                                     u++;
                                 }

@@ -179,6 +179,21 @@ public class Form1Tests : IDisposable
     }
 
     [Fact]
+    public void RelativeLinksAreFollowedFromThePageAddress()
+    {
+        pages["shop/index.html"] = "info@shop.test\n<a href=\"about.html\">About</a>\n<a href=\"/contact.html\">Contact</a>\n<a href=\"team/\">Team</a>\n";
+        pages["shop/about.html"] = "about@shop.test";
+        pages["contact.html"] = "contact@shop.test";
+        pages["shop/team"] = "team@shop.test";
+        Open("ribbonTabItem1");
+        C<TextBox>("textBoxX1").Text = root + "shop/index.html";
+        C<ComboBox>("comboBox1").SelectedItem = 1;
+        Crawl(DialogResult.No);
+
+        Assert.Equal(new[] { "info@shop.test", "about@shop.test", "contact@shop.test", "team@shop.test" }, Column("dataGridViewX1", 2));
+    }
+
+    [Fact]
     public void UrlListIsCrawledSiteBySiteUpToFiftyAddressesEachInTheFreeVersion()
     {
         pages["small"] = "one@small.test";
