@@ -582,11 +582,18 @@ namespace design
                 request.Timeout = timeout * 1000;
                 System.Text.Encoding encoding = System.Text.Encoding.GetEncoding("utf-8");
                 System.Net.WebResponse response = (System.Net.HttpWebResponse)request.GetResponse();
-                System.IO.Stream stream = response.GetResponseStream();
-                // The true flag lets a byte order mark in the response override UTF-8.
-                System.IO.StreamReader reader = new System.IO.StreamReader(stream, encoding, true);
-                string page = reader.ReadToEnd();
-                response.Close();
+                string page;
+                try
+                {
+                    System.IO.Stream stream = response.GetResponseStream();
+                    // The true flag lets a byte order mark in the response override UTF-8.
+                    System.IO.StreamReader reader = new System.IO.StreamReader(stream, encoding, true);
+                    page = reader.ReadToEnd();
+                }
+                finally
+                {
+                    response.Close();
+                }
 
                 System.Text.RegularExpressions.MatchCollection emailmatches = emailregex.Matches(page);
                 System.Text.RegularExpressions.MatchCollection phonematches = phoneregex.Matches(page);
