@@ -129,7 +129,7 @@ namespace design
                                             {
                                                 if (surl.Contains(qurl))
                                                 {
-                                                    surl.Replace(qurl, " ");
+                                                    surl = surl.Replace(qurl, " ");
                                                 }
 
                                                 // An exception from a single link is swallowed, so
