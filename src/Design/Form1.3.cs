@@ -719,14 +719,15 @@ namespace design
                     string[] text = new string[2000000];
                     Regex r;
                     r = new Regex(@"([a-zA-Z0-9_\-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)");
-                    string file = textBoxX3.Text.ToString();
+                    // filename holds textBoxX3's text, read on the UI thread by buttonX6_Click.
+                    string file = filename;
                     // Any path that contains ".xlsx" anywhere is read as a workbook, and all other
                     // paths are read as text lines.
                     if (file.Contains(".xlsx"))
                     {
                         try
                         {
-                            buttonX27.Visible = true;
+                            buttonX27.BeginInvoke((MethodInvoker)delegate { buttonX27.Visible = true; });
 
                             lfwait = 1;
                             wrk5.ReportProgress(100);
@@ -741,10 +742,13 @@ namespace design
                             System.Threading.Thread.Sleep(25);
                         }
 
-                        FileStream stream = new FileStream(filename, FileMode.Open);
-                        IExcelDataReader excelReader = ExcelReaderFactory.CreateOpenXmlReader(stream);
-                        DataSet result = excelReader.AsDataSet();
-                        stream.Close();
+                        DataSet result;
+                        using (FileStream stream = new FileStream(filename, FileMode.Open))
+                        {
+                            IExcelDataReader excelReader = ExcelReaderFactory.CreateOpenXmlReader(stream);
+                            result = excelReader.AsDataSet();
+                            excelReader.Close();
+                        }
                         // Every sheet is scanned cell by cell, and only the first match in each
                         // cell is reported.
                         foreach (DataTable table in result.Tables)
