@@ -744,9 +744,12 @@ namespace design
                         string linkurl = link.Value;
                         string subpath = "";
                         // A match of r starts with "href=", with or without a quote, and ends with
-                        // the character after the URL. Its save group is the URL alone.
+                        // the character after the URL; a match of r1 starts at the anchor. r's save
+                        // group and r1's group 1 are the URL alone.
                         if (linkurl.StartsWith("href"))
                             linkurl = link.Groups["save"].Value;
+                        else
+                            linkurl = link.Groups[1].Value;
                         if (flagmail == "expired")
                             break;
 

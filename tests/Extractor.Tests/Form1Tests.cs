@@ -194,6 +194,22 @@ public class Form1Tests : IDisposable
     }
 
     [Fact]
+    public void RelativeLinksOfDeeperPagesAreFollowedToo()
+    {
+        for (int i = 0; i < 4; i++)
+        {
+            pages[i == 0 ? "" : "p" + i] = "level" + i + "@shop.test\n<a href=\"p" + (i + 1) + "\">next</a>\n";
+        }
+        Open("ribbonTabItem1");
+        C<TextBox>("textBoxX1").Text = root;
+        C<ComboBox>("comboBox1").SelectedItem = 2;
+        Crawl(DialogResult.No);
+
+        Assert.Equal(new[] { "level0@shop.test", "level1@shop.test", "level2@shop.test", "level3@shop.test" }, Column("dataGridViewX1", 2));
+        Assert.DoesNotContain("p4", served);
+    }
+
+    [Fact]
     public void UrlListIsCrawledSiteBySiteUpToFiftyAddressesEachInTheFreeVersion()
     {
         pages["small"] = "one@small.test";
