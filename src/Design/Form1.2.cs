@@ -380,7 +380,7 @@ namespace design
 
 
                     string textboxvalue1 = textBoxX1.Text.ToString();
-                    if ((textboxvalue1.Contains(htp) == false))
+                    if ((textboxvalue1.Contains(htp) == false & textboxvalue1.Contains("https://") == false))
                     {
                         textboxvalue1 = htp + textboxvalue1;
                     }
@@ -464,7 +464,7 @@ namespace design
                             {
                                 string[] f = new String[50];
                                 ch = textBoxX1.Text;
-                                ch = textboxvalue1.Remove(0, 7);
+                                ch = textboxvalue1.Remove(0, textboxvalue1.IndexOf("://") + 3);
 
                                 int h = ch.IndexOf('/');
                                 if ((h > 0))
@@ -582,11 +582,18 @@ namespace design
                 request.Timeout = timeout * 1000;
                 System.Text.Encoding encoding = System.Text.Encoding.GetEncoding("utf-8");
                 System.Net.WebResponse response = (System.Net.HttpWebResponse)request.GetResponse();
-                System.IO.Stream stream = response.GetResponseStream();
-                // The true flag lets a byte order mark in the response override UTF-8.
-                System.IO.StreamReader reader = new System.IO.StreamReader(stream, encoding, true);
-                string page = reader.ReadToEnd();
-                response.Close();
+                string page;
+                try
+                {
+                    System.IO.Stream stream = response.GetResponseStream();
+                    // The true flag lets a byte order mark in the response override UTF-8.
+                    System.IO.StreamReader reader = new System.IO.StreamReader(stream, encoding, true);
+                    page = reader.ReadToEnd();
+                }
+                finally
+                {
+                    response.Close();
+                }
 
                 System.Text.RegularExpressions.MatchCollection emailmatches = emailregex.Matches(page);
                 System.Text.RegularExpressions.MatchCollection phonematches = phoneregex.Matches(page);
@@ -736,10 +743,13 @@ namespace design
                         int found = 0;
                         string linkurl = link.Value;
                         string subpath = "";
-                        // A match of r starts with "href=" plus a quote, 6 characters in all, and
-                        // they are removed here to leave the URL.
+                        // A match of r starts with "href=", with or without a quote, and ends with
+                        // the character after the URL; a match of r1 starts at the anchor. r's save
+                        // group and r1's group 1 are the URL alone.
                         if (linkurl.StartsWith("href"))
-                            linkurl = linkurl.Remove(0, 6);
+                            linkurl = link.Groups["save"].Value;
+                        else
+                            linkurl = link.Groups[1].Value;
                         if (flagmail == "expired")
                             break;
 
@@ -766,12 +776,17 @@ namespace design
                         // A relative link is one that x1 does not see as an absolute http(s) URL.
                         // Bare "#" and "/" are ignored, and so is every relative link found on
                         // pages whose URL contains "google".
+                        // Such a link is resolved against the page's address: "a.html" on
+                        // http://host/dir/page.html gives http://host/dir/a.html, "/a.html" gives
+                        // http://host/a.html.
                         if (!urlmatch.Success && !pageurl.Contains("google") && linkurl != "#" && linkurl != "/")
                         {
                             subpath = linkurl;
+                            Uri resolved;
                             if (subpath.EndsWith("/"))
                             {
-                                subpath = pageurl + subpath;
+                                if (Uri.TryCreate(new Uri(pageurl), subpath, out resolved))
+                                    linkurl = resolved.AbsoluteUri;
                             }
                             else if (ws > 0 || (ws == 0 && linkurl.Contains("contact")))
                             {
@@ -789,7 +804,8 @@ namespace design
                                 }
                                 if (found == 0)
                                 {
-                                    linkurl = pageurl + "/" + linkurl;
+                                    if (Uri.TryCreate(new Uri(pageurl), linkurl, out resolved))
+                                        linkurl = resolved.AbsoluteUri;
                                     suburls[u] = pageurl + " " + subpath;
                                     u++;
                                 }

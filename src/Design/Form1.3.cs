@@ -44,8 +44,11 @@ namespace design
                 {
                     // Per-site reset. gurlcount and bck1 must be zeroed together because
                     // ProgressChanged adds rows for gurl, maill and ph from bck1 up to gurlcount.
+                    // The empty Invoke returns once the UI thread has handled the progress reports
+                    // posted before it, so the previous site's rows are in the grid first.
                     // Row numbers in gnm1 restart at 1 for each site, while the grid keeps earlier
                     // rows.
+                    Invoke((MethodInvoker)delegate { });
                     gnm1 = 0;
                     j = 0;
                     z = 0;
@@ -68,9 +71,9 @@ namespace design
                     try
                     {
                         url = listBox4.Items[i].ToString();
-                        // The prefix is added when htp appears nowhere in the entry, not only when
-                        // it is missing from the start.
-                        if (url.Contains(htp) == false)
+                        // The prefix is added when neither htp nor https:// appears anywhere in the
+                        // entry, not only when it is missing from the start.
+                        if (url.Contains(htp) == false && url.Contains("https://") == false)
                             url = htp + url;
                         // fg must be set before ReportProgress because ProgressChanged copies fg
                         // into the status label.
@@ -126,7 +129,7 @@ namespace design
                                             {
                                                 if (surl.Contains(qurl))
                                                 {
-                                                    surl.Replace(qurl, " ");
+                                                    surl = surl.Replace(qurl, " ");
                                                 }
 
                                                 // An exception from a single link is swallowed, so
@@ -716,14 +719,15 @@ namespace design
                     string[] text = new string[2000000];
                     Regex r;
                     r = new Regex(@"([a-zA-Z0-9_\-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)");
-                    string file = textBoxX3.Text.ToString();
+                    // filename holds textBoxX3's text, read on the UI thread by buttonX6_Click.
+                    string file = filename;
                     // Any path that contains ".xlsx" anywhere is read as a workbook, and all other
                     // paths are read as text lines.
                     if (file.Contains(".xlsx"))
                     {
                         try
                         {
-                            buttonX27.Visible = true;
+                            buttonX27.BeginInvoke((MethodInvoker)delegate { buttonX27.Visible = true; });
 
                             lfwait = 1;
                             wrk5.ReportProgress(100);
@@ -738,10 +742,13 @@ namespace design
                             System.Threading.Thread.Sleep(25);
                         }
 
-                        FileStream stream = new FileStream(filename, FileMode.Open);
-                        IExcelDataReader excelReader = ExcelReaderFactory.CreateOpenXmlReader(stream);
-                        DataSet result = excelReader.AsDataSet();
-                        stream.Close();
+                        DataSet result;
+                        using (FileStream stream = new FileStream(filename, FileMode.Open))
+                        {
+                            IExcelDataReader excelReader = ExcelReaderFactory.CreateOpenXmlReader(stream);
+                            result = excelReader.AsDataSet();
+                            excelReader.Close();
+                        }
                         // Every sheet is scanned cell by cell, and only the first match in each
                         // cell is reported.
                         foreach (DataTable table in result.Tables)

@@ -149,9 +149,11 @@ public class Form1Tests : IDisposable
         return Application.OpenForms.OfType<Form2>().LastOrDefault();
     }
 
-    private void Crawl(DialogResult answer)
+    private void Crawl(DialogResult answer, int busy = 0)
     {
         C<Button>("buttonX1").PerformClick();
+        // The window stays busy for that many milliseconds after Start, handling no messages.
+        Thread.Sleep(busy);
         var worker = C<System.ComponentModel.BackgroundWorker>("backgroundWorker1");
         Until(() => !worker.IsBusy && C<Button>("buttonX1").Text == "Start", answer);
         Application.DoEvents();
@@ -177,6 +179,37 @@ public class Form1Tests : IDisposable
     }
 
     [Fact]
+    public void RelativeLinksAreFollowedFromThePageAddress()
+    {
+        pages["shop/index.html"] = "info@shop.test\n<a href=\"about.html\">About</a>\n<a href=\"/contact.html\">Contact</a>\n<a href=\"team/\">Team</a>\n";
+        pages["shop/about.html"] = "about@shop.test";
+        pages["contact.html"] = "contact@shop.test";
+        pages["shop/team"] = "team@shop.test";
+        Open("ribbonTabItem1");
+        C<TextBox>("textBoxX1").Text = root + "shop/index.html";
+        C<ComboBox>("comboBox1").SelectedItem = 1;
+        Crawl(DialogResult.No);
+
+        Assert.Equal(new[] { "info@shop.test", "about@shop.test", "contact@shop.test", "team@shop.test" }, Column("dataGridViewX1", 2));
+    }
+
+    [Fact]
+    public void RelativeLinksOfDeeperPagesAreFollowedToo()
+    {
+        for (int i = 0; i < 4; i++)
+        {
+            pages[i == 0 ? "" : "p" + i] = "level" + i + "@shop.test\n<a href=\"p" + (i + 1) + "\">next</a>\n";
+        }
+        Open("ribbonTabItem1");
+        C<TextBox>("textBoxX1").Text = root;
+        C<ComboBox>("comboBox1").SelectedItem = 2;
+        Crawl(DialogResult.No);
+
+        Assert.Equal(new[] { "level0@shop.test", "level1@shop.test", "level2@shop.test", "level3@shop.test" }, Column("dataGridViewX1", 2));
+        Assert.DoesNotContain("p4", served);
+    }
+
+    [Fact]
     public void UrlListIsCrawledSiteBySiteUpToFiftyAddressesEachInTheFreeVersion()
     {
         pages["small"] = "one@small.test";
@@ -195,6 +228,51 @@ public class Form1Tests : IDisposable
         Assert.Equal("user50@big.test", mails[50]);
         Assert.DoesNotContain("after", served);
         Assert.Equal(0, C<ListBox>("listBox4").Items.Count);
+    }
+
+    [Fact]
+    public void RowsOfEverySiteReachTheGridWhenTheWindowIsBusyMeanwhile()
+    {
+        foreach (string site in new[] { "a", "b", "c" })
+        {
+            pages[site] = "mail@" + site + ".test";
+        }
+        Open("ribbonTabItem1");
+        foreach (string site in new[] { "a", "b", "c" })
+        {
+            C<ListBox>("listBox4").Items.Add(root + site);
+        }
+        Crawl(DialogResult.No, 2000);
+
+        Assert.Equal(new[] { "mail@a.test", "mail@b.test", "mail@c.test" }, Column("dataGridViewX1", 2));
+    }
+
+    [Fact]
+    public void SiteGivenWithTheSecureSchemeIsFetchedFromThatAddress()
+    {
+        var secure = new System.Net.Sockets.TcpListener(IPAddress.Loopback, 0);
+        secure.Start();
+        int first = -1;
+        new Thread(() =>
+        {
+            try
+            {
+                using (var client = secure.AcceptTcpClient())
+                {
+                    first = client.GetStream().ReadByte();
+                }
+            }
+            catch (Exception)
+            {
+            }
+        }) { IsBackground = true }.Start();
+        Open("ribbonTabItem1");
+        C<TextBox>("textBoxX1").Text = "https://127.0.0.1:" + ((IPEndPoint)secure.LocalEndpoint).Port + "/";
+        Crawl(DialogResult.OK);
+        secure.Stop();
+
+        // 0x16 opens a TLS handshake: the crawl asked the site itself, over TLS.
+        Assert.Equal(0x16, first);
     }
 
     [Fact]
