@@ -850,7 +850,6 @@ namespace design
             listBox2.Items.Clear();
             toolStripProgressBar1.Visible = false;
             toolStripStatusLabel1.Text = "";
-            checks = "not";
             if (!reg)
             {
 
@@ -896,7 +895,8 @@ namespace design
                 if (fnamest == "end")
                 {
                     pw = 0;
-                    if (z > 0 && checks != "not")
+                    // Stop has set checks to "not" already, so only the count is tested here.
+                    if (z > 0)
                     {
                         DialogResult ds = DevComponents.DotNetBar.MessageBoxEx.Show(this, "Email found  " + z + "\r\nDo you want to Save Results?", "Keyword_Alert", MessageBoxButtons.YesNo);
 
@@ -939,7 +939,9 @@ namespace design
 
             }
             // Reset all per-run counters and buffers, so the next Start begins from zero whatever
-            // way this run ended.
+            // way this run ended. The run state becomes stopped only now, after the prompts above
+            // have tested it.
+            checks = "not";
             buttonX23.Visible = false;
             z = 0;
             gurlcount = 0;

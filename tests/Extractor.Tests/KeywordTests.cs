@@ -90,6 +90,7 @@ public class KeywordTests : IDisposable
 
     public void Dispose()
     {
+        WindowsFormsSynchronizationContext.AutoInstall = true;
         foreach (Form open in Application.OpenForms.Cast<Form>().Where(f => f != this.form).ToList())
         {
             open.Dispose();
@@ -146,6 +147,38 @@ public class KeywordTests : IDisposable
             Assert.Equal(new[] { "pizza@rome.example.com" }, this.Grid().Select(r => r[2]));
             Ui.Get<ToolStripItem>(this.form, "buttonItem11").PerformClick();
             Assert.EndsWith(",pizza@rome.example.com,,rome\r\n", Application.OpenForms.OfType<Form2>().Single().sb.ToString());
+        }
+        finally
+        {
+            engine.Close();
+        }
+    }
+
+    [Fact]
+    public void StopAfterAnAddressIsFoundOffersToSaveIt()
+    {
+        File.WriteAllText(Path.Combine(this.pages, "hotel.html"), "<html>Paris hotel: info@paris-hotel.example.com</html>");
+        File.WriteAllText(Path.Combine(this.pages, "cafe.html"), "<html>A cafe in paris: cafe@paris-cafe.example.com</html>");
+        HttpListener engine = SearchEngine.Server.Start(this.pages, "http://*:80/");
+        try
+        {
+            // The worker waits while its first row is added, and Stop is clicked then.
+            Waiting.Install(this.form);
+            Button start = Ui.Get<Button>(this.form, "buttonX9");
+            bool stopped = false;
+            Ui.Get<DataGridView>(this.form, "dataGridViewX3").RowsAdded += (s, e) =>
+            {
+                if (!stopped && start.Text == "Stop")
+                {
+                    stopped = true;
+                    start.PerformClick();
+                }
+            };
+            Ui.Get<Control>(this.form, "textBoxX4").Text = "paris";
+            var worker = Ui.Get<BackgroundWorker>(this.form, "backgroundWorker2");
+            List<string> texts = Ui.Run(start.PerformClick, t => !worker.IsBusy && start.Text == "Start");
+            Assert.True(stopped);
+            Assert.Equal(new[] { "email found 1", "Email found  1\r\nDo you want to Save Results?" }, texts);
         }
         finally
         {
