@@ -319,7 +319,7 @@ namespace design
                 // the lower selected indices unchanged.
                 for (int j = listBox1.SelectedIndices.Count - 1; j >= 0; j--)
                 {
-                    string s1 = listBox1.SelectedItem.ToString();
+                    string s1 = listBox1.Items[listBox1.SelectedIndices[j]].ToString();
                     listBox1.Items.RemoveAt(listBox1.SelectedIndices[j]);
                     int rp = Array.IndexOf(this.list1items, s1);
                     // The slot is set to null rather than removed, so the other entries keep their

@@ -187,6 +187,21 @@ public class KeywordTests : IDisposable
     }
 
     [Fact]
+    public void RemovedKeywordsLeaveTheKeywordList()
+    {
+        Ui.Click(this.form, "btnaddq");
+        Form6 add = Application.OpenForms.OfType<Form6>().Single();
+        Ui.Get<Control>(add, "textBoxX1").Text = "paris\r\nrome\r\noslo\r\nlima";
+        Ui.Click(add, "buttonX1");
+        ListBox keywords = Ui.Get<ListBox>(this.form, "listBox1");
+        keywords.SetSelected(1, true);
+        keywords.SetSelected(3, true);
+        Ui.Click(this.form, "buttonX25");
+        Assert.Equal(new[] { "paris", "oslo" }, keywords.Items.Cast<string>());
+        Assert.Equal(new[] { "paris", "oslo" }, Ui.Get<string[]>(this.form, "list1items").Where(k => k != null));
+    }
+
+    [Fact]
     public void PagesGiveLabelledPhonesAndEachEmailOnceLessExcluded()
     {
         Ui.Set(this.form, "list1", new[] { "noreply" }.Concat(new string[199]).ToArray());
