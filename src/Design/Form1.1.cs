@@ -817,12 +817,12 @@ namespace design
 
                         myDataReader.Close();
                         myconn.Close();
-                        // If anything in this branch throws, int_result stays 0 and the scan below
-                        // reads no columns.
                         int_result = schemaTable.Rows.Count;
                     }
                     catch (Exception)
                     {
+                        // An error in this branch goes on to the catch below, which hands it on.
+                        throw;
                     }
                 }
 
@@ -922,9 +922,10 @@ namespace design
                 }
 
             }
-            catch (Exception)
+            catch (Exception ex)
             {
-
+                // The error is handed to RunWorkerCompleted, which tells it instead of a result.
+                e.Result = ex;
             }
         }
 
@@ -995,7 +996,11 @@ namespace design
             // these prompts, and PerformClick runs the export synchronously before dexp goes back
             // to false.
             this.dexp = true;
-            if (!(this.reg))
+            if (e.Result is Exception)
+            {
+                MessageBoxEx.Show(this, "Extraction failed: " + ((Exception)e.Result).Message, "Database_Alert");
+            }
+            else if (!(this.reg))
             {
                 // The trial prompt uses >= 50, matching the == 50 break in the worker, which stops
                 // the count at exactly 50.

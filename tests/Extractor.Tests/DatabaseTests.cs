@@ -146,11 +146,12 @@ public class DatabaseTests : IDisposable
     }
 
     [Fact]
-    public void WrongPasswordOrMissingDatabaseIsTold()
+    public void WrongPasswordMissingDatabaseOrTableIsTold()
     {
         Assert.Contains("Invalid username/password, please try again", this.ExtractMySql("extractor_tests", "wrong", "contacts", false));
         Assert.Contains("Database not found. Please check the database name.", this.ExtractMySql("no_such_db", "extractor", "contacts", false));
         Assert.Empty(Application.OpenForms.OfType<databaseviewer>());
+        Assert.Equal(new[] { "Extraction failed: Table 'extractor_tests.no_such_table' doesn't exist" }, this.ExtractMySql("extractor_tests", "extractor", "no_such_table", false));
     }
 
     [Fact]
