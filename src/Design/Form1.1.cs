@@ -366,9 +366,12 @@ namespace design
                     skyflag = "f";
                 }
 
-                // The timeout box must hold an integer. Int32.Parse throws on anything else, and
-                // this handler does not catch it.
-                timeout = Int32.Parse(f.textBoxX1.Text.ToString());
+                // The timeout box must hold an integer. Anything else keeps the previous timeout.
+                int newtimeout;
+                if (Int32.TryParse(f.textBoxX1.Text.ToString(), out newtimeout))
+                {
+                    timeout = newtimeout;
+                }
 
 
             }
