@@ -632,10 +632,12 @@ string pm2=pm1.Remove (pm1.Length-1);
             {
                 
                 resp1 = (HttpWebResponse)request.GetResponse();
-                Stream resStream1 = resp1.GetResponseStream();
-                StreamReader sr = new StreamReader(resStream1, enc, true);
-                String myString = sr.ReadToEnd();
-                resp1.Close();
+                String myString;
+                using (resp1)
+                using (StreamReader sr = new StreamReader(resp1.GetResponseStream(), enc, true))
+                {
+                    myString = sr.ReadToEnd();
+                }
 
                 #region url
 
