@@ -794,6 +794,9 @@ string pm2=pm1.Remove (pm1.Length-1);
                                         AddItem(m2);
 
 
+                                        // Four pool threads append here at once.
+                                        lock (urls)
+                                        {
                                         urls[j] = m2;
 
 		j = j + 1;
@@ -801,6 +804,7 @@ string pm2=pm1.Remove (pm1.Length-1);
 		jcount = jcount + 1;
 
                                         dlink = dlink + 1;
+                                        }
                                     }
                                 }
                                 }
