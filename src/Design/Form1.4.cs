@@ -453,7 +453,7 @@ namespace design
                                     {
                                         if (url.Contains(ur1))
                                         {
-                                            url.Replace(ur1, " ");
+                                            url = url.Replace(ur1, " ");
                                         }
                                         try
                                         {

@@ -238,7 +238,7 @@ gurl[gurlcount] = ur;
                                             {
                                                 if (m2.StartsWith(htp))
                                                 {
-                                                    m2.Remove(0, 7);
+                                                    m2 = m2.Remove(0, 7);
                                                 }
                                                 if (ws > 0 || ws == 0 && m2.Contains("contact"))
                                                 {
