@@ -319,7 +319,7 @@ namespace design
                 // the lower selected indices unchanged.
                 for (int j = listBox1.SelectedIndices.Count - 1; j >= 0; j--)
                 {
-                    string s1 = listBox1.SelectedItem.ToString();
+                    string s1 = listBox1.Items[listBox1.SelectedIndices[j]].ToString();
                     listBox1.Items.RemoveAt(listBox1.SelectedIndices[j]);
                     int rp = Array.IndexOf(this.list1items, s1);
                     // The slot is set to null rather than removed, so the other entries keep their
@@ -366,9 +366,12 @@ namespace design
                     skyflag = "f";
                 }
 
-                // The timeout box must hold an integer. Int32.Parse throws on anything else, and
-                // this handler does not catch it.
-                timeout = Int32.Parse(f.textBoxX1.Text.ToString());
+                // The timeout box must hold an integer. Anything else keeps the previous timeout.
+                int newtimeout;
+                if (Int32.TryParse(f.textBoxX1.Text.ToString(), out newtimeout))
+                {
+                    timeout = newtimeout;
+                }
 
 
             }
@@ -817,12 +820,12 @@ namespace design
 
                         myDataReader.Close();
                         myconn.Close();
-                        // If anything in this branch throws, int_result stays 0 and the scan below
-                        // reads no columns.
                         int_result = schemaTable.Rows.Count;
                     }
                     catch (Exception)
                     {
+                        // An error in this branch goes on to the catch below, which hands it on.
+                        throw;
                     }
                 }
 
@@ -922,9 +925,10 @@ namespace design
                 }
 
             }
-            catch (Exception)
+            catch (Exception ex)
             {
-
+                // The error is handed to RunWorkerCompleted, which tells it instead of a result.
+                e.Result = ex;
             }
         }
 
@@ -995,7 +999,11 @@ namespace design
             // these prompts, and PerformClick runs the export synchronously before dexp goes back
             // to false.
             this.dexp = true;
-            if (!(this.reg))
+            if (e.Result is Exception)
+            {
+                MessageBoxEx.Show(this, "Extraction failed: " + ((Exception)e.Result).Message, "Database_Alert");
+            }
+            else if (!(this.reg))
             {
                 // The trial prompt uses >= 50, matching the == 50 break in the worker, which stops
                 // the count at exactly 50.

@@ -238,7 +238,7 @@ gurl[gurlcount] = ur;
                                             {
                                                 if (m2.StartsWith(htp))
                                                 {
-                                                    m2.Remove(0, 7);
+                                                    m2 = m2.Remove(0, 7);
                                                 }
                                                 if (ws > 0 || ws == 0 && m2.Contains("contact"))
                                                 {
@@ -632,10 +632,12 @@ string pm2=pm1.Remove (pm1.Length-1);
             {
                 
                 resp1 = (HttpWebResponse)request.GetResponse();
-                Stream resStream1 = resp1.GetResponseStream();
-                StreamReader sr = new StreamReader(resStream1, enc, true);
-                String myString = sr.ReadToEnd();
-                resp1.Close();
+                String myString;
+                using (resp1)
+                using (StreamReader sr = new StreamReader(resp1.GetResponseStream(), enc, true))
+                {
+                    myString = sr.ReadToEnd();
+                }
 
                 #region url
 
@@ -792,6 +794,9 @@ string pm2=pm1.Remove (pm1.Length-1);
                                         AddItem(m2);
 
 
+                                        // Four pool threads append here at once.
+                                        lock (urls)
+                                        {
                                         urls[j] = m2;
 
 		j = j + 1;
@@ -799,6 +804,7 @@ string pm2=pm1.Remove (pm1.Length-1);
 		jcount = jcount + 1;
 
                                         dlink = dlink + 1;
+                                        }
                                     }
                                 }
                                 }

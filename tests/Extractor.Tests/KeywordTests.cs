@@ -90,6 +90,7 @@ public class KeywordTests : IDisposable
 
     public void Dispose()
     {
+        WindowsFormsSynchronizationContext.AutoInstall = true;
         foreach (Form open in Application.OpenForms.Cast<Form>().Where(f => f != this.form).ToList())
         {
             open.Dispose();
@@ -151,6 +152,53 @@ public class KeywordTests : IDisposable
         {
             engine.Close();
         }
+    }
+
+    [Fact]
+    public void StopAfterAnAddressIsFoundOffersToSaveIt()
+    {
+        File.WriteAllText(Path.Combine(this.pages, "hotel.html"), "<html>Paris hotel: info@paris-hotel.example.com</html>");
+        File.WriteAllText(Path.Combine(this.pages, "cafe.html"), "<html>A cafe in paris: cafe@paris-cafe.example.com</html>");
+        HttpListener engine = SearchEngine.Server.Start(this.pages, "http://*:80/");
+        try
+        {
+            // The worker waits while its first row is added, and Stop is clicked then.
+            Waiting.Install(this.form);
+            Button start = Ui.Get<Button>(this.form, "buttonX9");
+            bool stopped = false;
+            Ui.Get<DataGridView>(this.form, "dataGridViewX3").RowsAdded += (s, e) =>
+            {
+                if (!stopped && start.Text == "Stop")
+                {
+                    stopped = true;
+                    start.PerformClick();
+                }
+            };
+            Ui.Get<Control>(this.form, "textBoxX4").Text = "paris";
+            var worker = Ui.Get<BackgroundWorker>(this.form, "backgroundWorker2");
+            List<string> texts = Ui.Run(start.PerformClick, t => !worker.IsBusy && start.Text == "Start");
+            Assert.True(stopped);
+            Assert.Equal(new[] { "email found 1", "Email found  1\r\nDo you want to Save Results?" }, texts);
+        }
+        finally
+        {
+            engine.Close();
+        }
+    }
+
+    [Fact]
+    public void RemovedKeywordsLeaveTheKeywordList()
+    {
+        Ui.Click(this.form, "btnaddq");
+        Form6 add = Application.OpenForms.OfType<Form6>().Single();
+        Ui.Get<Control>(add, "textBoxX1").Text = "paris\r\nrome\r\noslo\r\nlima";
+        Ui.Click(add, "buttonX1");
+        ListBox keywords = Ui.Get<ListBox>(this.form, "listBox1");
+        keywords.SetSelected(1, true);
+        keywords.SetSelected(3, true);
+        Ui.Click(this.form, "buttonX25");
+        Assert.Equal(new[] { "paris", "oslo" }, keywords.Items.Cast<string>());
+        Assert.Equal(new[] { "paris", "oslo" }, Ui.Get<string[]>(this.form, "list1items").Where(k => k != null));
     }
 
     [Fact]
