@@ -348,6 +348,7 @@ namespace design
                     // This blocks until all four lookups in the batch have set their events. The
                     // next batch is queued only after that.
                     WaitHandle.WaitAll(resetEventsverify);
+                    mxcount += 4;
                     // i is always a multiple of 4 here, so this is true only at multiples of 20
                     // (0, 20, 40…). That limits how often the grid is refreshed.
                     if (i % 10 == 0)
@@ -371,7 +372,7 @@ namespace design
                 if (vstop != "true")
                 {
                     int valid = 0;
-                    // Rows run from bck6 up to mxcount, the number of lookups finished so far.
+                    // Rows run from bck6 up to mxcount, the end of the batches finished so far.
                     // bck6 then advances by the rows added, so the next report and the completion
                     // handler carry on from there.
                     for (int i = bck6; i < mxcount; i++)
@@ -453,14 +454,15 @@ namespace design
                 // An empty MX answer is stored as "Invalid". The "valid" save mode drops rows
                 // whose MX cell holds exactly this text.
                 if (string.IsNullOrEmpty(mxname)) mxname = "Invalid";
-                // Each batch of four starts at a multiple of 4, so slot n is the address's own row.
-                lock (mx) { mx[mxcount - mxcount % 4 + n] = mxname; mxcount++; }
+                // mxcount is the batch's first row until backgroundWorker6 advances it after all
+                // four lookups, so slot n is the address's own row whatever order they finish in.
+                mx[mxcount + n] = mxname;
 
             }
             catch (Exception)
             {
-                System.Threading.Monitor.Exit(em);
             }
+            System.Threading.Monitor.Exit(em);
             // The event is set after the try/catch, so a failed lookup still releases its slot.
             // Otherwise WaitAll in backgroundWorker6 would block forever.
             resetEventsverify[n].Set();
