@@ -156,6 +156,7 @@ namespace design
         {
             lfwait = 0;
             BackgroundWorker bw = (BackgroundWorker)sender;
+            FileStream stream = null;
             try
             {
                 fopen = "false";
@@ -178,7 +179,7 @@ namespace design
                         bw.ReportProgress(100);
                         System.Threading.Thread.Sleep(25);
                     }
-                    FileStream stream = File.Open(vfilename, FileMode.Open);
+                    stream = File.Open(vfilename, FileMode.Open, FileAccess.Read);
                     Excel.IExcelDataReader excelReader1 = Excel.ExcelReaderFactory.CreateOpenXmlReader(stream);
                     DataSet source = excelReader1.AsDataSet();
                     foreach (DataTable vtable in source.Tables)
@@ -209,6 +210,8 @@ namespace design
                             break;
                         }
                     }
+                    excelReader1.Close();
+                    stream.Close();
                 }
                 else
                 {
@@ -244,6 +247,7 @@ namespace design
                 // Any failure while reading sets fopen. The completion handler then shows the
                 // close-the-file message instead of a count.
                 fopen = "true";
+                if (stream != null) stream.Close();
             }
         }
 

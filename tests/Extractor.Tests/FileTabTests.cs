@@ -145,10 +145,14 @@ public class FileTabTests : IDisposable
     [Fact]
     public void VerifyListLoadsFromWorkbook()
     {
+        string book = Write(Path.Combine(this.folder, "verify.xlsx"), "a@mx-one.test|b@nomx.test\nname|c@mx-two.test");
+        bool released = false;
+        Ui.Get<System.ComponentModel.BackgroundWorker>(this.form, "backgroundWorker5").DoWork += (s, e) => { File.Open(book, FileMode.Open, FileAccess.Read, FileShare.None).Close(); released = true; };
         Ui.Get<RibbonTabItem>(this.form, "ribbonTabItem5").Select();
-        var texts = Ui.Run(() => Pick(this.form, "buttonX34", Write(Path.Combine(this.folder, "verify.xlsx"), "a@mx-one.test|b@nomx.test\nname|c@mx-two.test")),
+        var texts = Ui.Run(() => Pick(this.form, "buttonX34", book),
             t => t.Count > 1 && !Ui.Get<System.ComponentModel.BackgroundWorker>(this.form, "backgroundWorker6").IsBusy);
         Assert.Equal("Email found  3.Start verification?", texts[0]);
         Assert.Equal(new[] { "a@mx-one.test", "b@nomx.test", "c@mx-two.test" }, Grid(this.form, "dataGridViewX5").Select(r => r[1]));
+        Assert.True(released);
     }
 }
