@@ -161,6 +161,10 @@ namespace design
             {
                 fopen = "false";
                 vnum = 0;
+                // Addresses of a scan that was stopped or not verified are dropped, so this scan
+                // starts at slot 0.
+                emailidscount = 0;
+                Array.Clear(emailids, 0, emailids.Length);
                 Regex vregx = new Regex(@"([a-zA-Z0-9_\-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)");
                 string extn = textBoxX7.Text.ToString();
                 // The branch is chosen by whether the path contains ".xlsx". Every other file is
@@ -275,7 +279,7 @@ namespace design
                 {                    
                     if (emailidscount > 0)
                     {                        
-                        DialogResult d = MessageBoxEx.Show(this, "Email found  " + emailidscount + ".Start verification?", "Verify_Alert", MessageBoxButtons.OK);
+                        DialogResult d = MessageBoxEx.Show(this, "Email found  " + emailidscount + ".Start verification?", "Verify_Alert", MessageBoxButtons.OKCancel);
                         if (d == DialogResult.OK)
                         {
                             buttonX35.PerformClick();
@@ -293,6 +297,13 @@ namespace design
                     }
                 }
            }
+            // Unless verification has started (it gives them back when it ends), a failed, stopped,
+            // declined or empty scan gives back the browse button and hides the label.
+            if (backgroundWorker6.IsBusy != true)
+            {
+                buttonX34.Enabled = true;
+                labelX28.Visible = false;
+            }
         }
 
 

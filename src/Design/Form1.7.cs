@@ -384,11 +384,12 @@ namespace design
                         // branch.
                         if (filepath.Contains(".xlsx"))
                         {
+                            FileStream stream = null;
                             try
                             {
-                                // The file is opened for reading while sharing is not allowed, so
-                                // a workbook that another program holds open throws here.
-                                FileStream stream = new FileStream(@filepath, FileMode.Open);
+                                // The file is opened for reading, shared with readers only, so a
+                                // workbook that another program holds open for writing throws here.
+                                stream = new FileStream(@filepath, FileMode.Open, FileAccess.Read);
                                 Excel.IExcelDataReader excelReader = Excel.ExcelReaderFactory.CreateOpenXmlReader(stream);
                                 //Create a DataSet.
                                 System.Data.DataSet dataTable = excelReader.AsDataSet();
@@ -431,6 +432,8 @@ namespace design
                             }
                             catch (Exception ex2)
                             {
+                                if (stream != null) stream.Close();
+                                DevComponents.DotNetBar.MessageBoxEx.Show(this, "Please check the file exist or open,if open ,please close the file and continue..", "Website_Alert");
                              }
                         }
                         else

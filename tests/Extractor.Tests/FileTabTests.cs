@@ -155,4 +155,17 @@ public class FileTabTests : IDisposable
         Assert.Equal(new[] { "a@mx-one.test", "b@nomx.test", "c@mx-two.test" }, Grid(this.form, "dataGridViewX5").Select(r => r[1]));
         Assert.True(released);
     }
+
+    [Fact]
+    public void DamagedWorkbookIsToldAndTheVerifyBrowseComesBack()
+    {
+        string damaged = Path.Combine(this.folder, "damaged.xlsx");
+        File.WriteAllText(damaged, "not a workbook");
+        Ui.Get<RibbonTabItem>(this.form, "ribbonTabItem1").Select();
+        Assert.Equal(new[] { "Please check the file exist or open,if open ,please close the file and continue.." }, Ui.Run(() => Pick(this.form, "buttonX53", damaged), t => t.Any()));
+        Ui.Get<RibbonTabItem>(this.form, "ribbonTabItem5").Select();
+        Assert.Equal(new[] { "Please close the file if the file is open" }, Ui.Run(() => Pick(this.form, "buttonX34", damaged), t => t.Any()));
+        Assert.True(Ui.Get<Button>(this.form, "buttonX34").Enabled);
+        Assert.False(Ui.Get<Control>(this.form, "labelX28").Visible);
+    }
 }
