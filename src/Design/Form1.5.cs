@@ -41,19 +41,20 @@ namespace design
 
         private void buttonX32_Click(object sender, EventArgs e)
         {
+            OleDbConnection con1 = null;
             try
             {
                 connectionmode = "msaccess";
                 string constring1 = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" + txtdatasource.Text.ToString() + ";Jet OLEDB:Database Password=" + txtmapaswd.Text.ToString();
-                OleDbConnection con1 = new OleDbConnection(constring1);
+                con1 = new OleDbConnection(constring1);
                 con1.Open();
                 int firsttbl = 0;
                 databaseviewer dbv = new databaseviewer();
                 // The restriction array is catalog, schema, table name and type. "TABLE" limits
                 // the list to user tables, and column 2 of each row is the table name.
                 DataTable schemaTable = con1.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, new object[] {null, null, null, "TABLE"});
-                // The viewer opens only while backgroundWorker4 is idle, and the connection is
-                // closed only on that path.
+                // The viewer opens only while backgroundWorker4 is idle. The connection is closed
+                // on every path.
                 if (backgroundWorker4.IsBusy != true)
                 {
                     dbv.cmb1.Items.Clear();
@@ -81,6 +82,10 @@ namespace design
 
             {
                 MessageBoxEx.Show(this, "Please chek the database name you specified is exist", "Database_alert");
+            }
+            finally
+            {
+                if (con1 != null) con1.Close();
             }
         }
 
@@ -726,7 +731,7 @@ namespace design
                 // directly.
                 mailMan.PopSsl = ssle;
                 // A port that is not a number throws here. The outer catch then ends the worker
-                // with no message.
+                // with the connection-error message.
                 mailMan.MailPort = int.Parse(textBoxX9.Text.ToString());
                 // A count of zero, including an empty mailbox, falls into the connection-error
                 // branch.
@@ -851,7 +856,7 @@ namespace design
             }
             catch (Exception)
             {
-
+                DevComponents.DotNetBar.MessageBoxEx.Show("Error occured while connecting to the mail server.");
             }
         }
 
@@ -915,9 +920,11 @@ namespace design
                     
                         for (int i = bck7; i < popemailcount; i++)
                         {
-                            dataGridViewX6.Rows.Add((i + 1), popemail[i]);
-                            dataGridViewX6.Rows[i].Selected = true;
+                            int idx = dataGridViewX6.Rows.Add((i + 1), popemail[i]);
+                            dataGridViewX6.Rows[idx].Selected = true;
                         }
+                        // A further run without Reset carries on after these rows.
+                        bck7 = popemailcount;
                         
                     
                     // The trial limit prompt offers export through buttonX42. Registered users get
