@@ -971,10 +971,12 @@ namespace design
                         {
                             // StreamWriter(path) replaces any existing file and writes UTF-8
                             // without a byte-order mark.
-                            System.IO.TextWriter tw = new System.IO.StreamWriter(filepath);
-                            tw.Flush();
-                            tw.Write(f.sb.ToString());
-                            tw.Close();
+                            using (System.IO.TextWriter tw = new System.IO.StreamWriter(filepath))
+                            {
+                                tw.Flush();
+                                tw.Write(f.sb.ToString());
+                                tw.Close();
+                            }
 
                             DevComponents.DotNetBar.MessageBoxEx.Show("successfully saved the results");
 
