@@ -31,6 +31,7 @@ namespace design
         private void buttonX1_Click(object sender, EventArgs e)
         {
             this.textBoxX1.Text = "";
+            this.fname = "";
             SaveFileDialog dialog = new SaveFileDialog();
             dialog.Filter = "CSV File (*.csv)|*.csv|txt files (*.txt)|*.txt";
             if (dialog.ShowDialog() == DialogResult.OK)
@@ -38,8 +39,8 @@ namespace design
                 this.textBoxX1.Text = dialog.FileName.ToString();
                 this.fname = dialog.FileName.ToString();
             }
-            // fname is set only when the dialog returns OK. After a cancel it still holds any path
-            // picked on an earlier click, and the save goes ahead to that path.
+            // fname is set only when the dialog returns OK, so a cancel asks for a location even
+            // after a path was picked on an earlier click.
             if (this.fname == "")
             {
                 MessageBoxEx.Show("Select location to save", "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
@@ -49,10 +50,12 @@ namespace design
                 try
                 {
                     // StreamWriter replaces any existing file and writes UTF-8 text.
-                    TextWriter writer = new StreamWriter(this.fname);
-                    writer.Flush();
-                    writer.Write(this.sb.ToString());
-                    writer.Close();
+                    using (TextWriter writer = new StreamWriter(this.fname))
+                    {
+                        writer.Flush();
+                        writer.Write(this.sb.ToString());
+                        writer.Close();
+                    }
                     // The form closes only after a successful write. Any failure, such as the file
                     // being held open elsewhere, keeps it open for another try.
                     MessageBoxEx.Show("successfully saved the results");

@@ -68,7 +68,7 @@ public class FileTabTests : IDisposable
     }
 
     /// <summary>Clicks a button whose handler opens a file dialog, and picks path in it.</summary>
-    internal static void Pick(Form1 form, string button, string path)
+    internal static void Pick(Form form, string button, string path)
     {
         var timer = new Timer { Interval = 100 };
         timer.Tick += (s, e) =>
@@ -80,7 +80,7 @@ public class FileTabTests : IDisposable
                 Func<Control, IEnumerable<Control>> all = null;
                 all = c => c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(all(x)));
                 all(dialog).OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
-                all(dialog).OfType<Button>().First(b => b.Text.Contains("Open")).PerformClick();
+                all(dialog).OfType<Button>().First(b => b.Text.Contains("Open") || b.Text.Contains("Save")).PerformClick();
             }
         };
         timer.Start();

@@ -37,17 +37,14 @@ public class FormsTests
     }
 
     [Fact]
-    public void Form2WritesItsTextToThePathPickedEarlier()
+    public void Form2WritesItsTextToThePathPicked()
     {
-        string path = Path.GetTempFileName();
+        string path = Path.Combine(Path.GetTempPath(), "formstests-" + Guid.NewGuid().ToString("N") + ".csv");
         var form = new Form2();
         form.sb.Append("No,Email\r\n1,info@example.com\r\n");
-        // A path picked on an earlier click stays in fname; this click's file dialog is cancelled.
-        typeof(Form2).GetField("fname", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(form, path);
         form.Show();
-        WithDialogsClosed(form, () => form.buttonX1.PerformClick());
+        Assert.Equal(new[] { "successfully saved the results" }, Ui.Run(() => FileTabTests.Pick(form, "buttonX1", path), t => form.IsDisposed));
         Assert.Equal("No,Email\r\n1,info@example.com\r\n", File.ReadAllText(path));
-        Assert.True(form.IsDisposed);
         File.Delete(path);
     }
 
