@@ -39,13 +39,14 @@ namespace design
         }
 
         /// <summary>
-        /// An unchecked source sets its flag field to "t". A checked one leaves its field as it
-        /// was.
+        /// An unchecked source sets its flag field to "t". A checked one leaves its field null,
+        /// also after an earlier attempt that the time box refused.
         /// </summary>
         private void buttonX1_Click(object sender, EventArgs e)
         {
             try
             {
+                this.fgoo = this.fb = this.fy = this.fs = this.fas = null;
                 if (!this.checkBoxX1.Checked)
                 {
                     this.fgoo = "t";
