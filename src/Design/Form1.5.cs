@@ -41,19 +41,20 @@ namespace design
 
         private void buttonX32_Click(object sender, EventArgs e)
         {
+            OleDbConnection con1 = null;
             try
             {
                 connectionmode = "msaccess";
                 string constring1 = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" + txtdatasource.Text.ToString() + ";Jet OLEDB:Database Password=" + txtmapaswd.Text.ToString();
-                OleDbConnection con1 = new OleDbConnection(constring1);
+                con1 = new OleDbConnection(constring1);
                 con1.Open();
                 int firsttbl = 0;
                 databaseviewer dbv = new databaseviewer();
                 // The restriction array is catalog, schema, table name and type. "TABLE" limits
                 // the list to user tables, and column 2 of each row is the table name.
                 DataTable schemaTable = con1.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, new object[] {null, null, null, "TABLE"});
-                // The viewer opens only while backgroundWorker4 is idle, and the connection is
-                // closed only on that path.
+                // The viewer opens only while backgroundWorker4 is idle. The connection is closed
+                // on every path.
                 if (backgroundWorker4.IsBusy != true)
                 {
                     dbv.cmb1.Items.Clear();
@@ -81,6 +82,10 @@ namespace design
 
             {
                 MessageBoxEx.Show(this, "Please chek the database name you specified is exist", "Database_alert");
+            }
+            finally
+            {
+                if (con1 != null) con1.Close();
             }
         }
 
@@ -156,10 +161,15 @@ namespace design
         {
             lfwait = 0;
             BackgroundWorker bw = (BackgroundWorker)sender;
+            FileStream stream = null;
             try
             {
                 fopen = "false";
                 vnum = 0;
+                // Addresses of a scan that was stopped or not verified are dropped, so this scan
+                // starts at slot 0.
+                emailidscount = 0;
+                Array.Clear(emailids, 0, emailids.Length);
                 Regex vregx = new Regex(@"([a-zA-Z0-9_\-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)");
                 string extn = textBoxX7.Text.ToString();
                 // The branch is chosen by whether the path contains ".xlsx". Every other file is
@@ -178,7 +188,7 @@ namespace design
                         bw.ReportProgress(100);
                         System.Threading.Thread.Sleep(25);
                     }
-                    FileStream stream = File.Open(vfilename, FileMode.Open);
+                    stream = File.Open(vfilename, FileMode.Open, FileAccess.Read);
                     Excel.IExcelDataReader excelReader1 = Excel.ExcelReaderFactory.CreateOpenXmlReader(stream);
                     DataSet source = excelReader1.AsDataSet();
                     foreach (DataTable vtable in source.Tables)
@@ -209,6 +219,8 @@ namespace design
                             break;
                         }
                     }
+                    excelReader1.Close();
+                    stream.Close();
                 }
                 else
                 {
@@ -244,6 +256,7 @@ namespace design
                 // Any failure while reading sets fopen. The completion handler then shows the
                 // close-the-file message instead of a count.
                 fopen = "true";
+                if (stream != null) stream.Close();
             }
         }
 
@@ -271,7 +284,7 @@ namespace design
                 {                    
                     if (emailidscount > 0)
                     {                        
-                        DialogResult d = MessageBoxEx.Show(this, "Email found  " + emailidscount + ".Start verification?", "Verify_Alert", MessageBoxButtons.OK);
+                        DialogResult d = MessageBoxEx.Show(this, "Email found  " + emailidscount + ".Start verification?", "Verify_Alert", MessageBoxButtons.OKCancel);
                         if (d == DialogResult.OK)
                         {
                             buttonX35.PerformClick();
@@ -289,6 +302,13 @@ namespace design
                     }
                 }
            }
+            // Unless verification has started (it gives them back when it ends), a failed, stopped,
+            // declined or empty scan gives back the browse button and hides the label.
+            if (backgroundWorker6.IsBusy != true)
+            {
+                buttonX34.Enabled = true;
+                labelX28.Visible = false;
+            }
         }
 
 
@@ -348,6 +368,7 @@ namespace design
                     // This blocks until all four lookups in the batch have set their events. The
                     // next batch is queued only after that.
                     WaitHandle.WaitAll(resetEventsverify);
+                    mxcount += 4;
                     // i is always a multiple of 4 here, so this is true only at multiples of 20
                     // (0, 20, 40…). That limits how often the grid is refreshed.
                     if (i % 10 == 0)
@@ -371,7 +392,7 @@ namespace design
                 if (vstop != "true")
                 {
                     int valid = 0;
-                    // Rows run from bck6 up to mxcount, the number of lookups finished so far.
+                    // Rows run from bck6 up to mxcount, the end of the batches finished so far.
                     // bck6 then advances by the rows added, so the next report and the completion
                     // handler carry on from there.
                     for (int i = bck6; i < mxcount; i++)
@@ -453,14 +474,15 @@ namespace design
                 // An empty MX answer is stored as "Invalid". The "valid" save mode drops rows
                 // whose MX cell holds exactly this text.
                 if (string.IsNullOrEmpty(mxname)) mxname = "Invalid";
-                // Each batch of four starts at a multiple of 4, so slot n is the address's own row.
-                lock (mx) { mx[mxcount - mxcount % 4 + n] = mxname; mxcount++; }
+                // mxcount is the batch's first row until backgroundWorker6 advances it after all
+                // four lookups, so slot n is the address's own row whatever order they finish in.
+                mx[mxcount + n] = mxname;
 
             }
             catch (Exception)
             {
-                System.Threading.Monitor.Exit(em);
             }
+            System.Threading.Monitor.Exit(em);
             // The event is set after the try/catch, so a failed lookup still releases its slot.
             // Otherwise WaitAll in backgroundWorker6 would block forever.
             resetEventsverify[n].Set();
@@ -709,7 +731,7 @@ namespace design
                 // directly.
                 mailMan.PopSsl = ssle;
                 // A port that is not a number throws here. The outer catch then ends the worker
-                // with no message.
+                // with the connection-error message.
                 mailMan.MailPort = int.Parse(textBoxX9.Text.ToString());
                 // A count of zero, including an empty mailbox, falls into the connection-error
                 // branch.
@@ -834,7 +856,7 @@ namespace design
             }
             catch (Exception)
             {
-
+                DevComponents.DotNetBar.MessageBoxEx.Show("Error occured while connecting to the mail server.");
             }
         }
 
@@ -898,9 +920,11 @@ namespace design
                     
                         for (int i = bck7; i < popemailcount; i++)
                         {
-                            dataGridViewX6.Rows.Add((i + 1), popemail[i]);
-                            dataGridViewX6.Rows[i].Selected = true;
+                            int idx = dataGridViewX6.Rows.Add((i + 1), popemail[i]);
+                            dataGridViewX6.Rows[idx].Selected = true;
                         }
+                        // A further run without Reset carries on after these rows.
+                        bck7 = popemailcount;
                         
                     
                     // The trial limit prompt offers export through buttonX42. Registered users get

@@ -68,7 +68,7 @@ public class FileTabTests : IDisposable
     }
 
     /// <summary>Clicks a button whose handler opens a file dialog, and picks path in it.</summary>
-    internal static void Pick(Form1 form, string button, string path)
+    internal static void Pick(Form form, string button, string path)
     {
         var timer = new Timer { Interval = 100 };
         timer.Tick += (s, e) =>
@@ -80,7 +80,7 @@ public class FileTabTests : IDisposable
                 Func<Control, IEnumerable<Control>> all = null;
                 all = c => c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(all(x)));
                 all(dialog).OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
-                all(dialog).OfType<Button>().First(b => b.Text.Contains("Open")).PerformClick();
+                all(dialog).OfType<Button>().First(b => b.Text.Contains("Open") || b.Text.Contains("Save")).PerformClick();
             }
         };
         timer.Start();
@@ -145,10 +145,27 @@ public class FileTabTests : IDisposable
     [Fact]
     public void VerifyListLoadsFromWorkbook()
     {
+        string book = Write(Path.Combine(this.folder, "verify.xlsx"), "a@mx-one.test|b@nomx.test\nname|c@mx-two.test");
+        bool released = false;
+        Ui.Get<System.ComponentModel.BackgroundWorker>(this.form, "backgroundWorker5").DoWork += (s, e) => { File.Open(book, FileMode.Open, FileAccess.Read, FileShare.None).Close(); released = true; };
         Ui.Get<RibbonTabItem>(this.form, "ribbonTabItem5").Select();
-        var texts = Ui.Run(() => Pick(this.form, "buttonX34", Write(Path.Combine(this.folder, "verify.xlsx"), "a@mx-one.test|b@nomx.test\nname|c@mx-two.test")),
+        var texts = Ui.Run(() => Pick(this.form, "buttonX34", book),
             t => t.Count > 1 && !Ui.Get<System.ComponentModel.BackgroundWorker>(this.form, "backgroundWorker6").IsBusy);
         Assert.Equal("Email found  3.Start verification?", texts[0]);
         Assert.Equal(new[] { "a@mx-one.test", "b@nomx.test", "c@mx-two.test" }, Grid(this.form, "dataGridViewX5").Select(r => r[1]));
+        Assert.True(released);
+    }
+
+    [Fact]
+    public void DamagedWorkbookIsToldAndTheVerifyBrowseComesBack()
+    {
+        string damaged = Path.Combine(this.folder, "damaged.xlsx");
+        File.WriteAllText(damaged, "not a workbook");
+        Ui.Get<RibbonTabItem>(this.form, "ribbonTabItem1").Select();
+        Assert.Equal(new[] { "Please check the file exist or open,if open ,please close the file and continue.." }, Ui.Run(() => Pick(this.form, "buttonX53", damaged), t => t.Any()));
+        Ui.Get<RibbonTabItem>(this.form, "ribbonTabItem5").Select();
+        Assert.Equal(new[] { "Please close the file if the file is open" }, Ui.Run(() => Pick(this.form, "buttonX34", damaged), t => t.Any()));
+        Assert.True(Ui.Get<Button>(this.form, "buttonX34").Enabled);
+        Assert.False(Ui.Get<Control>(this.form, "labelX28").Visible);
     }
 }
