@@ -55,7 +55,7 @@ public class Form1Tests : IDisposable
 
     public void Dispose()
     {
-        listener.Close();
+        listener.Stop();
         licence.Stop();
         if (form != null)
         {

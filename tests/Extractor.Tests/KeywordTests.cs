@@ -150,7 +150,7 @@ public class KeywordTests : IDisposable
         }
         finally
         {
-            engine.Close();
+            engine.Stop();
         }
     }
 
@@ -182,7 +182,7 @@ public class KeywordTests : IDisposable
         }
         finally
         {
-            engine.Close();
+            engine.Stop();
         }
     }
 
