@@ -77,7 +77,7 @@ Partial Public Class frmDesign
                     ' A ColsBox binds its field through its first row, other tables through their
                     ' first column.
                     Dim controlTag As Hashtable = CType(Tables.ActiveControl.Tag, Hashtable)
-                    Dim fid As String = IIf(controlTag("ControlType") = "ColsBox", Tables.ActiveControl.TableRows(1).FieldID, Tables.ActiveControl.TableCols(1).FieldID)
+                    Dim fid As String = If(controlTag("ControlType") = "ColsBox", Tables.ActiveControl.TableRows(1).FieldID, Tables.ActiveControl.TableCols(1).FieldID)
                     dr = _dataSet.Tables("S_ClassField").Select("FGuid='" & fid & "'")
                     ' When no field row matches, the list is left empty and the visibility of both
                     ' editors stays as it was.
