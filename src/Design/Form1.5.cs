@@ -220,7 +220,6 @@ namespace design
                         }
                     }
                     excelReader1.Close();
-                    stream.Close();
                 }
                 else
                 {
@@ -256,6 +255,9 @@ namespace design
                 // Any failure while reading sets fopen. The completion handler then shows the
                 // close-the-file message instead of a count.
                 fopen = "true";
+            }
+            finally
+            {
                 if (stream != null) stream.Close();
             }
         }
