@@ -42,9 +42,18 @@ Public Class DialogTests
         c.GetType().GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
 
+    ' Runs act in the image editor opened on a 100 x 50 picture and gives back the size of the
+    ' picture that the editor hands back.
+    Private Function EditedSize(ByVal act As Action(Of ImageEditForm)) As Size
+        WhenShown(act)
+        Dim result As Image = Design.EditImagefun.ImageEdit(New Bitmap(100, 50))
+        Rethrow()
+        Return result.Size
+    End Function
+
     <Fact>
     Public Sub ImageEditRotatesCutsAndHandsTheResultBack()
-        WhenShown(Of ImageEditForm)(
+        Assert.Equal(New Size(50, 80), EditedSize(
             Sub(f)
                 f.txtDegree.Text = "90"
                 f.btnRotate.PerformClick()
@@ -53,30 +62,24 @@ Public Class DialogTests
                 Raise(f.labSelect, "OnClick")
                 Raise(f.pcb, "OnDoubleClick")
                 f.btnOk.PerformClick()
-            End Sub)
-        Dim result As Image = Design.EditImagefun.ImageEdit(New Bitmap(100, 50))
-        Rethrow()
-        Assert.Equal(New Size(50, 80), result.Size)
+            End Sub))
     End Sub
 
     <Fact>
     Public Sub ImageEditUndoAfterRestoreKeepsTheOriginal()
-        WhenShown(Of ImageEditForm)(
+        Assert.Equal(New Size(100, 50), EditedSize(
             Sub(f)
                 f.txtDegree.Text = "90"
                 f.btnRotate.PerformClick()
                 f.btnInit.PerformClick()
                 f.btnCancel.PerformClick()
                 f.btnOk.PerformClick()
-            End Sub)
-        Dim result As Image = Design.EditImagefun.ImageEdit(New Bitmap(100, 50))
-        Rethrow()
-        Assert.Equal(New Size(100, 50), result.Size)
+            End Sub))
     End Sub
 
     <Fact>
     Public Sub ImageEditCutAtTheEdgeKeepsThePicture()
-        WhenShown(Of ImageEditForm)(
+        Assert.Equal(New Size(100, 50), EditedSize(
             Sub(f)
                 f.BottomCut.Checked = True
                 f.labSelect.Top = 0
@@ -85,10 +88,7 @@ Public Class DialogTests
                 WhenShown(Of Form)(Sub(message) message.Close())
                 Raise(f.pcb, "OnDoubleClick")
                 f.btnOk.PerformClick()
-            End Sub)
-        Dim result As Image = Design.EditImagefun.ImageEdit(New Bitmap(100, 50))
-        Rethrow()
-        Assert.Equal(New Size(100, 50), result.Size)
+            End Sub))
     End Sub
 
     <Fact>
