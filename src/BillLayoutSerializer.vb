@@ -330,14 +330,14 @@ Friend Module BillLayoutSerializer
 
     Public Function GetAppDirectory() As Object
         Try
-            Dim i As AppDomain
-            Dim j As String
-            i = AppDomain.CurrentDomain
-            j = i.BaseDirectory
+            Dim domain As AppDomain
+            Dim directory As String
+            domain = AppDomain.CurrentDomain
+            directory = domain.BaseDirectory
             ' Forward slashes are normalised and a trailing backslash is ensured, so "C:/App"
             ' becomes "C:\App\". On error the result is Nothing.
-            j = Replace(j, "/", "\")
-            GetAppDirectory = IIf(Right(j, 1) = "\", j, j & "\")
+            directory = Replace(directory, "/", "\")
+            GetAppDirectory = IIf(Right(directory, 1) = "\", directory, directory & "\")
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         End Try

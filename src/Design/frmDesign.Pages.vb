@@ -11,7 +11,7 @@ Partial Public Class frmDesign
 
 #End Region
 
-    Private Sub LoadPageBackground(ByVal A_0 As String)
+    Private Sub LoadPageBackground(ByVal pageGuid As String)
         Dim mDataSet As DataSet
         Dim mH As Integer
         Dim mW As Integer
@@ -25,7 +25,7 @@ Partial Public Class frmDesign
         Try
             DesignBill.StatusMessagePanel.Text = "请稍候，正在" & "转载页面..."
             Dim drs() As DataRow
-            drs = _dataSet.Tables("S_Pages").Select("FGuid='" & A_0 & "'")
+            drs = _dataSet.Tables("S_Pages").Select("FGuid='" & pageGuid & "'")
             If drs.Length < 0 Then Exit Sub
             ' Clear also removes Shape and TextBox1, so they are added back before the new page's
             ' tables are loaded.
@@ -63,7 +63,7 @@ Partial Public Class frmDesign
                 strRealBackImage = AppHelpers.ToStringOrEmpty(_currentPageRow.Item("FBackImage"))
                 If Len(strRealBackImage) = 0 Then
                     _backBitmap = New Bitmap(mW, mH)
-                    SaveBackgroundImage(A_0, _backBitmap)
+                    SaveBackgroundImage(pageGuid, _backBitmap)
                     GoTo DrawPage
                 End If
                 '解析相对路径
@@ -104,10 +104,10 @@ Partial Public Class frmDesign
                     g.Dispose()
                     ' The saved image is the rescaled file image at its own size. The page bitmap
                     ' keeps the page size, so anything beyond it is cut off on screen.
-                    SaveBackgroundImage(A_0, ImgX)
+                    SaveBackgroundImage(pageGuid, ImgX)
                 Else
                     _backBitmap = New Bitmap(mW, mH)
-                    SaveBackgroundImage(A_0, _backBitmap)
+                    SaveBackgroundImage(pageGuid, _backBitmap)
                     GoTo DrawPage
                 End If
             Else
@@ -116,7 +116,7 @@ Partial Public Class frmDesign
                 ' SQLite binds "?" by position, not by the parameter name, so the order of added
                 ' parameters is what counts.
                 mCommand = New SqliteCommand("Select * From BackImage Where PageGuid=?")
-                mCommand.Parameters.Add(New SqliteParameter("PageGuid", A_0))
+                mCommand.Parameters.Add(New SqliteParameter("PageGuid", pageGuid))
                 mConnect.Open()
                 mCommand.Connection = mConnect
                 ' Only the first record for this page is read; the stored bytes must hold a format
@@ -131,7 +131,7 @@ Partial Public Class frmDesign
                     strBackImage = AppHelpers.ToStringOrEmpty(_currentPageRow.Item("FBackImage"))
                     If Len(strBackImage) = 0 Then
                         _backBitmap = New Bitmap(mW, mH)
-                        SaveBackgroundImage(A_0, _backBitmap)
+                        SaveBackgroundImage(pageGuid, _backBitmap)
                     Else
                         '解析相对路径
                         Dim mFile1 As IO.FileInfo
@@ -164,11 +164,11 @@ Partial Public Class frmDesign
                                 0 _
                                 )
                             g.Dispose()
-                            SaveBackgroundImage(A_0, ImgX)
+                            SaveBackgroundImage(pageGuid, ImgX)
                             GoTo DrawPage
                         Else
                             _backBitmap = New Bitmap(mW, mH)
-                            SaveBackgroundImage(A_0, _backBitmap)
+                            SaveBackgroundImage(pageGuid, _backBitmap)
                         End If
                     End If
                 End If
@@ -181,7 +181,7 @@ DrawPage:
             _backImage = _backBitmap.Clone
             pctBack.SendToBack()
             '加载IMG到Bill中
-            Call LoadImage(A_0)
+            Call LoadImage(pageGuid)
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         Finally
@@ -244,11 +244,11 @@ DrawPage:
         End If
     End Function
     ''' <summary>
-    ''' Looks up the S_Class row whose FCode equals A_0 and creates it if absent. The last "_"
+    ''' Looks up the S_Class row whose FCode equals classCode and creates it if absent. The last "_"
     ''' segment picks the name: "X_Header" becomes 单据头, "X_Footer" becomes 单据尾, and "X_Line1"
     ''' becomes "分录_Line1". After an error the message is shown and Nothing is returned.
     ''' </summary>
-    Private Function GetOrCreateClassGuid(ByVal A_0 As String) As String
+    Private Function GetOrCreateClassGuid(ByVal classCode As String) As String
         Dim mFGuid As String
         Dim mBuf() As String
         Dim mDtRow As DataRow
@@ -258,15 +258,15 @@ DrawPage:
         Try
             '查询所对应的ID
             mDataTable = _dataSet.Tables("S_Class")
-            mDataRow = mDataTable.Select("FCode='" & A_0 & "'")
+            mDataRow = mDataTable.Select("FCode='" & classCode & "'")
             If mDataRow.Length <= 0 Then
                 mDtRow = mDataTable.NewRow
                 With mDtRow
                     .BeginEdit()
                     mFGuid = BillLayoutSerializer.GuidGenerator.NewGuid
                     .Item("FGuid") = mFGuid
-                    .Item("FCode") = A_0
-                    mBuf = Split(A_0, "_")
+                    .Item("FCode") = classCode
+                    mBuf = Split(classCode, "_")
                     mControlType = mBuf(mBuf.Length - 1)
                     Select Case mControlType
                         Case "Header"
@@ -297,25 +297,25 @@ DrawPage:
         End Try
     End Function
     ''' <summary>
-    ''' A_0 must be a Table, because it is assigned to one directly.
+    ''' sender must be a Table, because it is assigned to one directly.
     ''' </summary>
-    Private Sub HandleControlClick(ByVal A_0 As System.Object, ByVal A_1 As System.EventArgs) Handles Tables.Click
+    Private Sub HandleControlClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tables.Click
         Dim mCtl As Control
-        Dim bo As Boolean
+        Dim isSelected As Boolean
         Dim mTable As Table
         Try
             _isModified = False
-            mTable = A_0
+            mTable = sender
             ' Collection indexes start at 1.
             For i As Integer = 1 To _tableList.Count
                 mCtl = _tableList.Item(i)
                 If mCtl.Name = mTable.Name Then
-                    bo = True
+                    isSelected = True
                     Exit For
                 End If
             Next
             ' A Shift-click on a table that is not in _tableList skips InitializeTables.
-            If Not bo And Not (_modifierKeys = EnumShiftCtrlAlt.Shift) Then
+            If Not isSelected And Not (_modifierKeys = EnumShiftCtrlAlt.Shift) Then
                 Call InitializeTables()
             End If
             Call SelectControl(mTable)

@@ -14,7 +14,7 @@ Partial Public Class frmDesign
             Dim i As Integer
             Dim myCol2 As Microsoft.VisualBasic.Collection
             Dim j As Integer
-            Dim str1 As String
+            Dim formatText As String
             Dim value As Object
 
             ' Each newly picked row starts with no key accepted yet.
@@ -118,8 +118,8 @@ Partial Public Class frmDesign
                     ' The format argument row reads the value from the row directly above, so it
                     ' must sit just below the format row. On row 0 the index is -1, and the
                     ' exception goes to the message box.
-                    str1 = AppHelpers.ToStringOrEmpty(F4Grid.Item(nRowIndex - 1, 1))
-                    Select Case str1
+                    formatText = AppHelpers.ToStringOrEmpty(F4Grid.Item(nRowIndex - 1, 1))
+                    Select Case formatText
                         ' Only these three spelled-out formats take a zero-padding argument; any
                         ' other format hides the editors.
                         Case "<数字大写>", "<人民币大写>", "<人民币大写(数字)>"

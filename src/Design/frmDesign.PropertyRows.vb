@@ -382,20 +382,20 @@ Partial Public Class frmDesign
 
     ''' <summary>
     ''' Writes a value, its caption and a visibility flag into the property row whose FType equals
-    ''' A_0 and whose FKey equals A_1. Both are needed because FKey alone is not unique: FHeight and
+    ''' propertyType and whose FKey equals key. Both are needed because FKey alone is not unique: FHeight and
     ''' FWidth each occur under two types.
     ''' </summary>
-    Private Sub UpdateRowValue(ByVal A_0 As String, _
-                   ByVal A_1 As String, _
-                   ByVal A_2 As String, _
-                   ByVal A_3 As String, _
-                   Optional ByVal A_4 As Boolean = True)
+    Private Sub UpdateRowValue(ByVal propertyType As String, _
+                   ByVal key As String, _
+                   ByVal value As String, _
+                   ByVal caption As String, _
+                   Optional ByVal visible As Boolean = True)
         Dim r As DataRow()
         Dim drNew As DataRow
         ' Single quotes are doubled because DataTable.Select takes string literals in single
-        ' quotes. An unescaped quote in A_0 or A_1 would end the literal early and break the
+        ' quotes. An unescaped quote in propertyType or key would end the literal early and break the
         ' filter expression.
-        r = _f4Table.Select("FType='" & Replace(A_0, "'", "''") & "' and FKey='" & Replace(A_1, "'", "''") & "'")
+        r = _f4Table.Select("FType='" & Replace(propertyType, "'", "''") & "' and FKey='" & Replace(key, "'", "''") & "'")
         ' An unknown FType/FKey pair is ignored silently: no row is added and nothing is reported.
         If r.Length <= 0 Then
             Exit Sub
@@ -404,10 +404,10 @@ Partial Public Class frmDesign
         ' second match exists only if the rows have been added again.
         drNew = r(0)
         drNew.BeginEdit()
-        drNew.Item("FValue") = A_2
-        ' A_4 is optional and defaults to True, so callers that leave it out mark the row visible.
-        drNew.Item("FVisible") = A_4
-        drNew.Item("FValueCaption") = A_3
+        drNew.Item("FValue") = value
+        ' visible is optional and defaults to True, so callers that leave it out mark the row visible.
+        drNew.Item("FVisible") = visible
+        drNew.Item("FValueCaption") = caption
         drNew.EndEdit()
     End Sub
 

@@ -170,12 +170,12 @@ Public Class frmField
             Next
         End If
     End Sub
-    Private p As Int16
+    Private activatedOnce As Int16
     Private Sub frmField_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Runs only on the first activation. Setting Text raises TextChanged, which fills the
         ' other controls from the stored field.
-        If p = 0 Then
-            p = 1
+        If activatedOnce = 0 Then
+            activatedOnce = 1
             cmbField.Text = FieldCaption
         End If
     End Sub

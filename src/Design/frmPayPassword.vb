@@ -63,7 +63,7 @@ Namespace Design
 
         Private Function BandingFields() As Boolean
             Dim fs() As String
-            Dim obj As String, dvObj As DataView
+            Dim elementCaption As String, dvObj As DataView
             Dim i As Integer, row As DataRow
             fs = "Acct:Date:Money:Number:BillType".Split(":")
             dvObj = Parentds.Tables("S_ClassField").DefaultView
@@ -72,23 +72,23 @@ Namespace Design
                 Select Case fs(i)
                     Case "Acct"
                         dvObj.RowFilter = "S_Class='" & TableID & "' And FIsSystem=0 And FName='" & Trim(cmbAcct.Text) & "'"
-                        obj = "签发人账号"
+                        elementCaption = "签发人账号"
                     Case "Date"
                         dvObj.RowFilter = "S_Class='" & TableID & "' And FIsSystem=0 And FName='" & Trim(cmbDate.Text) & "'And FFieldType=" & 4
-                        obj = "签发日期"
+                        elementCaption = "签发日期"
                     Case "Money"
                         dvObj.RowFilter = "S_Class='" & TableID & "' And FIsSystem=0 And FName='" & Trim(cmbMoney.Text) & "'And FFieldType=" & 3
-                        obj = "金额"
+                        elementCaption = "金额"
                     Case "Number"
                         dvObj.RowFilter = "S_Class='" & TableID & "' And FIsSystem=0 And FName='" & Trim(cmbNumber.Text) & "'"
-                        obj = "凭证号码"
+                        elementCaption = "凭证号码"
                     Case "BillType"
-                        obj = "业务种类"
+                        elementCaption = "业务种类"
                 End Select
                 ' Every element except BillType must match a non-system field of this template by
                 ' trimmed name. Date must also have FFieldType 4, and Money FFieldType 3.
                 If Not fs(i) = "BillType" And dvObj.Count = 0 Then
-                    MsgBox("""" & obj & """" & "设置错误！", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
+                    MsgBox("""" & elementCaption & """" & "设置错误！", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
                     dt.Rows.Clear()
                     Return False
                 End If
@@ -191,11 +191,11 @@ Namespace Design
                 cmbMoney.Items.Add(s)
                 cmbNumber.Items.Add(s)
             Next
-            Dim Obj() As String
+            Dim billTypes() As String
             ' This order fixes the stored index: 支票 is "0" and 其它 is "4".
-            Obj = "支票:银行汇票申请书:银行本票申请书:汇兑凭证:其它".Split(":")
-            For i = 0 To Obj.Length - 1
-                cmbBillType.Items.Add(Obj(i))
+            billTypes = "支票:银行汇票申请书:银行本票申请书:汇兑凭证:其它".Split(":")
+            For i = 0 To billTypes.Length - 1
+                cmbBillType.Items.Add(billTypes(i))
             Next
         End Sub
         Private Sub InitCmb()

@@ -79,24 +79,24 @@ Namespace Design
 
         Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
             Try
-                Dim str As String = String.Empty '拼接字符串专用
-                Dim str1 As String = String.Empty '拼接字符串专用	
-                Dim str2 As String = String.Empty
-                Dim str3 As String = String.Empty
+                Dim item As String = String.Empty '拼接字符串专用
+                Dim op As String = String.Empty '拼接字符串专用	
+                Dim fieldText As String = String.Empty
+                Dim listed As String = String.Empty
                 Dim Flag As Boolean = False '标记
                 Dim K As Integer
                 ' Add does nothing unless a field is selected in lstAll.
                 Dim mview As New System.Windows.Forms.ListBox.SelectedObjectCollection(lstAll)
                 If mview.Count = 0 Then Exit Sub
-                If lstAll.SelectedIndex > -1 Then str2 = lstAll.Items(lstAll.SelectedIndex)
-                If lstfx.SelectedIndex > -1 Then str1 = lstfx.Items(lstfx.SelectedIndex)
+                If lstAll.SelectedIndex > -1 Then fieldText = lstAll.Items(lstAll.SelectedIndex)
+                If lstfx.SelectedIndex > -1 Then op = lstfx.Items(lstfx.SelectedIndex)
                 ' Each list item is a field followed by its operator, e.g. "[Qty]*". With no
                 ' operator selected it is the bare field.
-                str = str2 & str1
+                item = fieldText & op
                 '检查是否已存在
                 For K = 0 To lstSelect.Items.Count - 1
-                    str3 = lstSelect.Items(K)
-                    If str3 = str Then
+                    listed = lstSelect.Items(K)
+                    If listed = item Then
                         Flag = True
                         Exit For
                     End If
@@ -104,7 +104,7 @@ Namespace Design
                 ' SUM and MID are only accepted as the first item. Once anything is listed they
                 ' are refused.
                 If lstSelect.Items.Count > 0 Then
-                    Select Case str1
+                    Select Case op
                         Case "SUM"
                             Flag = True
                         Case "MID"
@@ -113,19 +113,19 @@ Namespace Design
                 End If
                 '添加
                 If Flag = False Then
-                    If str <> "" Then
-                        Select Case str1
+                    If item <> "" Then
+                        Select Case op
                             Case "SUM"
-                                lstSelect.Items.Add("SUM{" & str2 & "}")
+                                lstSelect.Items.Add("SUM{" & fieldText & "}")
                                 ' After SUM or MID, nothing more can be added until an item is
                                 ' removed.
                                 btnAdd.Enabled = False
                             Case "MID"
                                 ' MID is inserted with the fixed arguments 1,1.
-                                lstSelect.Items.Add("MID{" & str2 & ",1,1}")
+                                lstSelect.Items.Add("MID{" & fieldText & ",1,1}")
                                 btnAdd.Enabled = False
                             Case Else
-                                lstSelect.Items.Add(str)
+                                lstSelect.Items.Add(item)
                         End Select
                     End If
                 End If
