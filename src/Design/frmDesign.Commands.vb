@@ -180,7 +180,7 @@ Partial Public Class frmDesign
                     ' BindTables runs before the new page is added, while the current page is
                     ' unchanged.
                     BindTables()
-                    AddPage2()
+                    AddPage()
                 Case "BackImage"
                     ChooseBackgroundImage()
                 Case "New"

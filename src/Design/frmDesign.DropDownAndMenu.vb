@@ -149,7 +149,7 @@ Partial Public Class frmDesign
                     ' Runs every toolbar button whose Tag equals the menu name, so a menu item
                     ' behaves the same as its toolbar button.
                     If tbControl.Buttons(intTemp).Tag = objMenuItem.Name Then
-                        OnToolBarButtonClick2(tbControl.Buttons(intTemp), New System.Windows.Forms.ToolBarButtonClickEventArgs(tbControl.Buttons(intTemp)))
+                        OnControlBarButtonClick(tbControl.Buttons(intTemp), New System.Windows.Forms.ToolBarButtonClickEventArgs(tbControl.Buttons(intTemp)))
                     End If
                 Next
             Case "ToolBar"

@@ -57,7 +57,7 @@ Partial Public Class frmDesign
     ''' Buttons are matched by Tag. Clicking a pushed button releases it and clears the pending
     ''' element type. Every other button is released, so at most one type is pending.
     ''' </summary>
-    Private Sub OnToolBarButtonClick2(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbControl.ButtonClick
+    Private Sub OnControlBarButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbControl.ButtonClick
         Dim i As Integer
         Dim buttonKey As String
         Dim otherKey As String

@@ -26,7 +26,7 @@ Partial Public Class frmDesign
         If EditToDesignName = "" Then Me.Text = "单据设计器-" & FileName
         _currentPage = 0
         If _dataSet.Tables("S_Pages").Rows.Count = 0 Then
-            AddPage2()
+            AddPage()
         Else
             LoadPageBackground(_dataSet.Tables("S_Pages").Select("", "FPage")(0).Item("FGuid"))
         End If

@@ -192,7 +192,7 @@ DrawPage:
             If Not mConnect Is Nothing Then mConnect.Close()
         End Try
     End Sub
-    Private Sub AddPage2()
+    Private Sub AddPage()
         Dim mRow As DataRow
         Const mPaperName As String = "A4"
         Dim mHotKey As String
