@@ -80,7 +80,7 @@ Friend Module BillLayoutSerializer
     End Function
 
 
-    Public Sub SavePageLayout(ByVal ds As DataSet, ByVal pageID As String, ByVal billTable As BillControls.Table, ByVal index As Integer)
+    Public Sub SavePageLayout(ByVal ds As DataSet, ByVal pageID As String, ByVal billTable As BillControls.Table, ByVal dpi As Integer)
         Dim tpPtrDR As DataRow
         Dim tpKey As String
         Dim tpView As DataRow()

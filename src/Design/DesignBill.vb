@@ -81,8 +81,8 @@ Namespace Design
         Private Sub ResizeRulers(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closing, pctBack.SizeChanged
             ' Rulers are 20 pixels thick and 24 longer than the picture, e.g. width 600 gives a
             ' 624-by-20 ruler.
-            HRuler.Size = New Size(pctBack.Width + DefaultState, 20)
-            VRuler.Size = New Size(20, pctBack.Height + DefaultState)
+            HRuler.Size = New Size(pctBack.Width + RulerExtraLength, 20)
+            VRuler.Size = New Size(20, pctBack.Height + RulerExtraLength)
         End Sub
 
         Private Sub ForwardMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles F4Grid.MouseUp

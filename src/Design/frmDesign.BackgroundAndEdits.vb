@@ -32,8 +32,8 @@ Partial Public Class frmDesign
                 _currentPageRow.EndEdit()
                 iWidth = _currentPageRow("FWidth")
                 iHeight = _currentPageRow("FHeight")
-                iWidth = PixelsToUnits(CDbl(iWidth))
-                iHeight = PixelsToUnits(CDbl(iHeight))
+                iWidth = MillimetersToPixels(CDbl(iWidth))
+                iHeight = MillimetersToPixels(CDbl(iHeight))
                 tmpImage = Image.FromFile(strFile)
                 With tmpImage
                     ' Scales the image to its size at 96 dpi, e.g. 2480 px wide at 300 dpi gives
@@ -132,7 +132,7 @@ Partial Public Class frmDesign
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnFormValidating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub ConfirmClose(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         ' The close is cancelled when ConfirmSaveChanges returns False.
         e.Cancel = Not ConfirmSaveChanges()
@@ -155,8 +155,8 @@ Partial Public Class frmDesign
         Dim tmpIcon As String
         Dim htag As Hashtable
         Try
-            ' Edits are applied only while _ignoreKeys is set.
-            If _ignoreKeys Then
+            ' Edits are applied only while _editStarted is set.
+            If _editStarted Then
                 _currentRow = F4Grid.CurrentRowIndex
                 If _currentRow > -1 Then
                     ' The first grid column holds the property caption; the Case strings below
@@ -303,7 +303,7 @@ Partial Public Class frmDesign
         Try
             ' Runs before the button check, so a right-click also resets tables and hides the
             ' labels.
-            InitializeTables()
+            ClearSelection()
             SetLabelsFor(Tables.ActiveControl, False)
             If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
             _isDragging = True
@@ -374,7 +374,7 @@ Partial Public Class frmDesign
     Private Sub OnShapeMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctBack.MouseUp
 
         If _isDragging Then
-            InitializeTables()
+            ClearSelection()
             ' With no pending toolbar button the drag selects tables; with one it adds a table of
             ' that kind.
             If _pendingButton Is Nothing Then

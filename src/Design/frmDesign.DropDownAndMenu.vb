@@ -9,7 +9,7 @@ Partial Public Class frmDesign
         _isDirty = True
 
         Try
-            _ignoreKeys = False
+            _editStarted = False
         Catch ex As Exception
 
         End Try
@@ -22,9 +22,9 @@ Partial Public Class frmDesign
 
         _isDirty = True
         Try
-            ' Changes are applied only after MarkChanged has set _ignoreKeys. While AppInfo has it
+            ' Changes are applied only after MarkChanged has set _editStarted. While AppInfo has it
             ' cleared, the row is marked dirty but no table is touched.
-            If Me._ignoreKeys Then
+            If Me._editStarted Then
                 Me._currentRow = Me.F4Grid.CurrentRowIndex
                 If Me._currentRow > -1 Then
                     ' Column 0 of the current grid row holds the property name. Each case applies
@@ -128,11 +128,11 @@ Partial Public Class frmDesign
 
 #Region "自定义方法"
     ''' <summary>
-    ''' This is the only place that turns on _ignoreKeys, which ApplyCellFormat needs before it
+    ''' This is the only place that turns on _editStarted, which ApplyCellFormat needs before it
     ''' changes anything.
     ''' </summary>
     Private Sub MarkChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles F4ComboBox.DropDown
-        _ignoreKeys = True
+        _editStarted = True
         _isDirty = True
     End Sub
     Private Sub OnToolBarButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbTool.ButtonClick

@@ -341,7 +341,7 @@ Partial Public Class frmDesign
             MenuItemA_D.Item(_pendingButton.Tag).Checked = False
             _pendingButton = Nothing
             SelectControl(Tables(Tables.Count))
-            SaveTableSettings(NewTable)
+            ShowTableProperties(NewTable)
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         End Try
@@ -400,13 +400,13 @@ Partial Public Class frmDesign
     ''' <summary>
     ''' This runs on key release.
     ''' </summary>
-    Private Sub OnKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub OnFormKeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         ResizeRulers(sender, e)
     End Sub
 #End Region
 
 #Region "删除焦点控件(是一个子函数)"
-    Private Sub InitializeTables()
+    Private Sub ClearSelection()
         Try
             ' Handles are hidden while the old list is still in place, because SetLabelsFor walks
             ' _tableList.

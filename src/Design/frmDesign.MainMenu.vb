@@ -382,10 +382,9 @@ Partial Public Class frmDesign
         Return CInt(AppHelpers.PixelsToTwips(Point, CShort(Me.Scale)))
     End Function
     ''' <summary>
-    ''' The Double overload converts millimetres to pixels, while the Integer overload converts
-    ''' pixels to twips. The argument's type alone decides which conversion runs.
+    ''' Converts millimetres to pixels at Scale; PixelsToUnits converts pixels to twips.
     ''' </summary>
-    Private Function PixelsToUnits(ByVal Point As Double) As Integer
+    Private Function MillimetersToPixels(ByVal Point As Double) As Integer
         Return CInt(AppHelpers.MillimetersToPixels(Point, CShort(Me.Scale)))
     End Function
 End Class

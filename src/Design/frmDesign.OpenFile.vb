@@ -37,7 +37,7 @@ Partial Public Class frmDesign
     ''' Builds the tables of one page from S_Controls, S_Row and S_Col, the reverse of
     ''' BillLayoutSerializer.SavePageLayout.
     ''' </summary>
-    Private Sub LoadImage(ByVal pageGuid As String)
+    Private Sub LoadPageTables(ByVal pageGuid As String)
         Dim ctlRow, cellRow As DataRow
         Dim classRows() As DataRow
         Dim t As Table

@@ -181,7 +181,7 @@ DrawPage:
             _backImage = _backBitmap.Clone
             pctBack.SendToBack()
             '加载IMG到Bill中
-            Call LoadImage(pageGuid)
+            Call LoadPageTables(pageGuid)
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         Finally
@@ -314,16 +314,16 @@ DrawPage:
                     Exit For
                 End If
             Next
-            ' A Shift-click on a table that is not in _tableList skips InitializeTables.
+            ' A Shift-click on a table that is not in _tableList skips ClearSelection.
             If Not isSelected And Not (_modifierKeys = EnumShiftCtrlAlt.Shift) Then
-                Call InitializeTables()
+                Call ClearSelection()
             End If
             Call SelectControl(mTable)
             Call SetLabelsFor(mTable, True)
             ' Settings are saved, and _isModified set, only when the table has both columns and
             ' rows.
             If mTable.TableCols.Count > 0 And mTable.TableRows.Count > 0 Then
-                Call SaveTableSettings(mTable)
+                Call ShowTableProperties(mTable)
                 _isModified = True
             End If
         Catch ex As Exception

@@ -9,7 +9,7 @@ Partial Public Class frmDesign
     ''' passes a group (FType), a key, the stored value, the text shown, and a flag. The element's
     ''' ControlType decides that flag and which groups the row filter lets through.
     ''' </summary>
-    Private Sub SaveTableSettings(ByVal t As Table)
+    Private Sub ShowTableProperties(ByVal t As Table)
         Try
             ' Set to -1 before refilling, so no row index from the previously shown element stays
             ' in use.

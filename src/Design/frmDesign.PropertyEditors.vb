@@ -18,7 +18,7 @@ Partial Public Class frmDesign
             Dim value As Object
 
             ' Each newly picked row starts with no key accepted yet.
-            _ignoreKeys = False
+            _editStarted = False
             Dim nRowIndex As Integer = F4Grid.CurrentRowIndex
             ' CurrentRowIndex is -1 when the grid has no current row.
             If nRowIndex = -1 Then
@@ -179,7 +179,7 @@ Partial Public Class frmDesign
                     rowColForm = Nothing
                     ' Redraws the table so it shows the rows or columns the dialog changed.
                     Tables.ActiveControl.Refresh()
-                    SaveTableSettings(Tables.ActiveControl)
+                    ShowTableProperties(Tables.ActiveControl)
                 Case "行数"
                     Dim rowColForm As frmRowCol = New frmRowCol
                     rowColForm.ds = _dataSet
@@ -192,7 +192,7 @@ Partial Public Class frmDesign
                     rowColForm.Dispose()
                     rowColForm = Nothing
                     Tables.ActiveControl.Refresh()
-                    SaveTableSettings(Tables.ActiveControl)
+                    ShowTableProperties(Tables.ActiveControl)
                 Case "字段名"
                     Dim table As BillControls.Table = Tables.ActiveControl
                     Dim controlTag As Hashtable = CType(Tables.ActiveControl.Tag, Hashtable)
@@ -294,7 +294,7 @@ Partial Public Class frmDesign
             End Select
             ' Sticky flag: once any key gets through, it stays True until a new row is picked,
             ' which resets it to False. A later swallowed key does not clear it.
-            _ignoreKeys = CBool(IIf(_ignoreKeys, True, Not e.Handled))
+            _editStarted = CBool(IIf(_editStarted, True, Not e.Handled))
         Catch ex As Exception
             AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         End Try

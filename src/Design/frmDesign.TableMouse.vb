@@ -172,9 +172,9 @@ Partial Public Class frmDesign
                 Me.PanOffsetX = CInt(e.X / 2 * -1)
                 Me.PanOffsetY = CInt(e.Y / 2 * -1)
 
-                ' _pageCount and _resizeHeight hold the new width and height during a handle drag,
+                ' _resizeWidth and _resizeHeight hold the new width and height during a handle drag,
                 ' so they are zeroed at its start.
-                Me._pageCount = 0
+                Me._resizeWidth = 0
                 Me._resizeHeight = 0
             End If
         End If
@@ -211,12 +211,12 @@ Partial Public Class frmDesign
                     ' The bottom edge stays fixed. For example, top 100, height 50 and mouse at y
                     ' 80 give a new height of 70 with the bottom still at 150.
                     Me._resizeHeight = c1.Size.Height + (c1.Location.Y - p1.Y)
-                    Me._pageCount = c1.Size.Width + (c1.Location.X - p1.X)
+                    Me._resizeWidth = c1.Size.Width + (c1.Location.X - p1.X)
                     ' Neither width nor height may drop below 15 pixels.
                     If Me._resizeHeight < 15 Then Me._resizeHeight = 15
-                    If Me._pageCount < 15 Then Me._pageCount = 15
+                    If Me._resizeWidth < 15 Then Me._resizeWidth = 15
                     newSize.Height = Me._resizeHeight
-                    newSize.Width = Me._pageCount
+                    newSize.Width = Me._resizeWidth
                     c1.Size = newSize
                     c1.Location = newLocation
                 Case "Labels(1)"    ' 上
@@ -232,39 +232,39 @@ Partial Public Class frmDesign
                     newLocation.X = c1.Location.X
                     newLocation.Y = p1.Y
                     Me._resizeHeight = c1.Size.Height + (c1.Location.Y - p1.Y)
-                    Me._pageCount = p1.X - c1.Left
+                    Me._resizeWidth = p1.X - c1.Left
                     If Me._resizeHeight < 15 Then Me._resizeHeight = 15
-                    If Me._pageCount < 15 Then Me._pageCount = 15
+                    If Me._resizeWidth < 15 Then Me._resizeWidth = 15
                     newSize.Height = Me._resizeHeight
-                    newSize.Width = Me._pageCount
+                    newSize.Width = Me._resizeWidth
                     c1.Size = newSize
                     c1.Location = newLocation
                 Case "Labels(3)"    ' 左
                     newLocation.Y = c1.Location.Y
                     newLocation.X = p1.X
-                    Me._pageCount = c1.Size.Width + (c1.Location.X - p1.X)
-                    If Me._pageCount < 15 Then Me._pageCount = 15
+                    Me._resizeWidth = c1.Size.Width + (c1.Location.X - p1.X)
+                    If Me._resizeWidth < 15 Then Me._resizeWidth = 15
                     newSize.Height = c1.Height
-                    newSize.Width = Me._pageCount
+                    newSize.Width = Me._resizeWidth
                     c1.Size = newSize
                     c1.Location = newLocation
                 Case "Labels(4)"    ' 右
                     ' The left edge stays fixed. For example, left 100 and mouse at x 180 give a
                     ' width of 80.
-                    Me._pageCount = p1.X - c1.Left
-                    If Me._pageCount < 15 Then Me._pageCount = 15
+                    Me._resizeWidth = p1.X - c1.Left
+                    If Me._resizeWidth < 15 Then Me._resizeWidth = 15
                     newSize.Height = c1.Height
-                    newSize.Width = Me._pageCount
+                    newSize.Width = Me._resizeWidth
                     c1.Size = newSize
                 Case "Labels(5)"    ' 左下
                     newLocation.X = p1.X
                     newLocation.Y = c1.Location.Y
                     Me._resizeHeight = p1.Y - c1.Top
-                    Me._pageCount = c1.Size.Width + (c1.Location.X - p1.X)
+                    Me._resizeWidth = c1.Size.Width + (c1.Location.X - p1.X)
                     If Me._resizeHeight < 15 Then Me._resizeHeight = 15
-                    If Me._pageCount < 15 Then Me._pageCount = 15
+                    If Me._resizeWidth < 15 Then Me._resizeWidth = 15
                     newSize.Height = Me._resizeHeight
-                    newSize.Width = Me._pageCount
+                    newSize.Width = Me._resizeWidth
                     c1.Size = newSize
                     c1.Location = newLocation
                 Case "Labels(6)"    ' 下
@@ -275,11 +275,11 @@ Partial Public Class frmDesign
                     c1.Size = newSize
                 Case "Labels(7)"    ' 右下
                     Me._resizeHeight = p1.Y - c1.Top
-                    Me._pageCount = p1.X - c1.Left
+                    Me._resizeWidth = p1.X - c1.Left
                     If Me._resizeHeight < 15 Then Me._resizeHeight = 15
-                    If Me._pageCount < 15 Then Me._pageCount = 15
+                    If Me._resizeWidth < 15 Then Me._resizeWidth = 15
                     newSize.Height = Me._resizeHeight
-                    newSize.Width = Me._pageCount
+                    newSize.Width = Me._resizeWidth
                     c1.Size = newSize
             End Select
 

@@ -14,7 +14,7 @@ Partial Public Class frmDesign
     Public Event MainMenuClick As MainMenuClickEventHandler
 #Region "---------------模块级变量--------------"
     Private _currentPageRow As DataRow
-    Private Const DefaultState As Integer = 24
+    Private Const RulerExtraLength As Integer = 24
     Private _backBitmap As Bitmap
     Private Scale As Integer = 96
     Private _pendingButton As ToolBarButton
@@ -29,7 +29,7 @@ Partial Public Class frmDesign
     Private _isModified As Boolean
     Private _isEditing As Boolean
     Private _currentRow As Integer
-    Private _ignoreKeys As Boolean
+    Private _editStarted As Boolean
     Private _currentPage As Integer
     Private _modifierKeys As EnumShiftCtrlAlt
     Private _isDirty As Boolean
@@ -40,7 +40,7 @@ Partial Public Class frmDesign
     Private _dragStartY As Integer
     Private PanOffsetX As Integer
     Private PanOffsetY As Integer
-    Private _pageCount As Integer
+    Private _resizeWidth As Integer
     Private _resizeHeight As Integer
     Public EditToDesignName As String = ""
     Public EditToDesignBillID As String = ""
