@@ -17,70 +17,70 @@ Partial Public Class frmDesign
 
 #Region "工具栏条-同构-布局"
     Private Sub TileHorizontally()
-        Dim kdzk As Integer, blda As DataTable, j As Integer, dqk As DataRowView, kj As Control, fname As String
+        Dim nextLeft As Integer, layout As DataTable, j As Integer, layoutRow As DataRowView, ctl As Control, fname As String
         ' With fewer than two selected fields there is nothing to arrange, and nothing happens.
         If _tableList.Count > 1 Then
-            blda = CaptureLayout()
-            blda.DefaultView.Sort = "FLeft"
+            layout = CaptureLayout()
+            layout.DefaultView.Sort = "FLeft"
             ' The leftmost field keeps its left edge, and every other field is placed flush after
             ' the previous one. Tops are not touched.
-            dqk = blda.DefaultView.Item(0)
-            kdzk = dqk.Item("FLeft")
-            For j = 0 To blda.DefaultView.Count - 1
-                dqk = blda.DefaultView.Item(j)
-                fname = dqk.Item("FName")
-                kj = Tables.Item(fname)
-                kj.Left = kdzk
-                kdzk = kdzk + kj.Width
-                PositionResizeHandles(kj)
+            layoutRow = layout.DefaultView.Item(0)
+            nextLeft = layoutRow.Item("FLeft")
+            For j = 0 To layout.DefaultView.Count - 1
+                layoutRow = layout.DefaultView.Item(j)
+                fname = layoutRow.Item("FName")
+                ctl = Tables.Item(fname)
+                ctl.Left = nextLeft
+                nextLeft = nextLeft + ctl.Width
+                PositionResizeHandles(ctl)
             Next j
         End If
     End Sub
     Private Sub DistributeHorizontally()
-        Dim jkd, kdzk, xxdkd As Integer, blda As DataTable, j, blkz As Integer, dqhd As DataRow, dqk As DataRowView, kj As Control, fname As String
+        Dim rightEdge, nextLeft, totalWidth As Integer, layout As DataTable, j, gap As Integer, row As DataRow, layoutRow As DataRowView, ctl As Control, fname As String
         If _tableList.Count > 1 Then
-            blda = CaptureLayout()
+            layout = CaptureLayout()
             ' The view is sorted twice on purpose. First by right edge descending, to read the
             ' rightmost edge. Then by left edge, so the loop below places fields from left to
             ' right.
-            blda.DefaultView.Sort = "FRight Desc"
-            dqk = blda.DefaultView.Item(0)
-            jkd = dqk.Item("FRight")
-            blda.DefaultView.Sort = "FLeft"
-            dqk = blda.DefaultView.Item(0)
-            kdzk = dqk.Item("FLeft")
+            layout.DefaultView.Sort = "FRight Desc"
+            layoutRow = layout.DefaultView.Item(0)
+            rightEdge = layoutRow.Item("FRight")
+            layout.DefaultView.Sort = "FLeft"
+            layoutRow = layout.DefaultView.Item(0)
+            nextLeft = layoutRow.Item("FLeft")
             '循环每个控件,累加宽度
-            For j = 0 To blda.Rows.Count - 1
-                dqhd = blda.Rows.Item(j)
-                xxdkd = xxdkd + dqhd.Item("FWidth")
+            For j = 0 To layout.Rows.Count - 1
+                row = layout.Rows.Item(j)
+                totalWidth = totalWidth + row.Item("FWidth")
             Next j
             ' Spare horizontal room split into Count - 1 gaps. Example: rightmost edge 300,
             ' leftmost left 100 and widths totalling 140 over three fields give (300 - 100 - 140)
             ' / 2 = 30. The Count > 1 guard keeps the divisor above zero. "/" divides as Double,
             ' and the result is rounded when stored in the Integer.
-            blkz = (jkd - kdzk - xxdkd) / (blda.Rows.Count - 1)
+            gap = (rightEdge - nextLeft - totalWidth) / (layout.Rows.Count - 1)
             ' When the widths exceed the span, the gap becomes 0. The fields then sit edge to edge
             ' and reach past the old rightmost edge.
-            If blkz < 0 Then
-                blkz = 0
+            If gap < 0 Then
+                gap = 0
             End If
 
             ' This walks the view in left-edge order. Each field starts where the previous one
             ' ended plus the gap, so the order must stay.
-            For j = 0 To blda.DefaultView.Count - 1
-                dqk = blda.DefaultView.Item(j)
-                fname = dqk.Item("FName")
+            For j = 0 To layout.DefaultView.Count - 1
+                layoutRow = layout.DefaultView.Item(j)
+                fname = layoutRow.Item("FName")
 
-                kj = Tables.Item(fname)
-                kj.Left = kdzk
-                kdzk = kdzk + (kj.Width + blkz)
-                PositionResizeHandles(kj)
+                ctl = Tables.Item(fname)
+                ctl.Left = nextLeft
+                nextLeft = nextLeft + (ctl.Width + gap)
+                PositionResizeHandles(ctl)
             Next j
         End If
 
     End Sub
     Private Function CaptureLayout() As DataTable
-        Dim i As Integer, kj As Control, hd As DataRow
+        Dim i As Integer, ctl As Control, row As DataRow
         If _layoutTable Is Nothing Then
             _layoutTable = New DataTable("LocalAndSize")
             _layoutTable.Columns.Add("FName", GetType(String))
@@ -98,53 +98,53 @@ Partial Public Class frmDesign
         _layoutTable.Clear()
         ' _tableList is a Collection, so it is indexed from 1.
         For i = 1 To _tableList.Count
-            kj = _tableList.Item(i)
-            hd = _layoutTable.NewRow
-            hd.BeginEdit()
-            hd.Item("FName") = kj.Name
-            hd.Item("FLeft") = kj.Left
-            hd.Item("FTop") = kj.Top
-            hd.Item("FWidth") = kj.Width
-            hd.Item("FHeight") = kj.Height
-            hd.Item("FRight") = kj.Left + kj.Width
-            hd.Item("FBottom") = kj.Top + kj.Height
-            hd.EndEdit()
-            _layoutTable.Rows.Add(hd)
+            ctl = _tableList.Item(i)
+            row = _layoutTable.NewRow
+            row.BeginEdit()
+            row.Item("FName") = ctl.Name
+            row.Item("FLeft") = ctl.Left
+            row.Item("FTop") = ctl.Top
+            row.Item("FWidth") = ctl.Width
+            row.Item("FHeight") = ctl.Height
+            row.Item("FRight") = ctl.Left + ctl.Width
+            row.Item("FBottom") = ctl.Top + ctl.Height
+            row.EndEdit()
+            _layoutTable.Rows.Add(row)
         Next i
         Return _layoutTable
     End Function
 
     Private Sub MatchWidth()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
                     ' The reference field is matched by Name. Any selected field sharing that name
                     ' is left unchanged as well.
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Width = Tables.ActiveControl.Width
-                        PositionResizeHandles(jk)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Width = Tables.ActiveControl.Width
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
     Private Sub MatchHeight()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Height = Tables.ActiveControl.Height
-                        PositionResizeHandles(jk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Height = Tables.ActiveControl.Height
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
@@ -153,34 +153,34 @@ Partial Public Class frmDesign
 
 
     Private Sub MatchSize()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Size = Tables.ActiveControl.Size
-                        PositionResizeHandles(jk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Size = Tables.ActiveControl.Size
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
     Private Sub AlignTop()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Top = Tables.ActiveControl.Top
-                        PositionResizeHandles(jk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Top = Tables.ActiveControl.Top
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
@@ -189,20 +189,20 @@ Partial Public Class frmDesign
 
     '控件相对于参照控件对齐布局-垂直居中
     Private Sub CenterVertically()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
                         ' The half difference is rounded to an Integer, to the even side on .5.
                         ' Example: reference top 10 and height 50 with a field of height 21 gives
                         ' 10 + 14.5, stored as 24.
-                        jk.Top = Tables.ActiveControl.Top + (Tables.ActiveControl.Height - jk.Height) / 2
-                        PositionResizeHandles(jk)
+                        ctl.Top = Tables.ActiveControl.Top + (Tables.ActiveControl.Height - ctl.Height) / 2
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
@@ -210,68 +210,68 @@ Partial Public Class frmDesign
     End Sub
     '控件相对于参照控件对齐布局-底部对齐
     Private Sub AlignBottom()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Top = Tables.ActiveControl.Top + (Tables.ActiveControl.Height - jk.Height)
-                        PositionResizeHandles(jk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Top = Tables.ActiveControl.Top + (Tables.ActiveControl.Height - ctl.Height)
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
     Private Sub AlignLeft()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Left = Tables.ActiveControl.Left
-                        PositionResizeHandles(jk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Left = Tables.ActiveControl.Left
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
     Private Sub CenterHorizontally()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Left = Tables.ActiveControl.Left + (Tables.ActiveControl.Width - jk.Width) / 2
-                        PositionResizeHandles(jk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Left = Tables.ActiveControl.Left + (Tables.ActiveControl.Width - ctl.Width) / 2
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
     Private Sub AlignRight()
-        Dim dqzk As Integer
-        Dim jk As Control
+        Dim i As Integer
+        Dim ctl As Control
         If _tableList.Count > 1 Then
             If ReferenceControlExists() Then
-                For dqzk = 1 To _tableList.Count '循环所有的控件.所有控件
-                    jk = _tableList.Item(dqzk)
-                    If jk.Name <> Tables.ActiveControl.Name Then
-                        jk.Left = Tables.ActiveControl.Left + (Tables.ActiveControl.Width - jk.Width)
-                        PositionResizeHandles(jk)
+                For i = 1 To _tableList.Count '循环所有的控件.所有控件
+                    ctl = _tableList.Item(i)
+                    If ctl.Name <> Tables.ActiveControl.Name Then
+                        ctl.Left = Tables.ActiveControl.Left + (Tables.ActiveControl.Width - ctl.Width)
+                        PositionResizeHandles(ctl)
                     End If
-                Next dqzk
+                Next i
             Else
                 MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
             End If
@@ -282,13 +282,13 @@ Partial Public Class frmDesign
     ''' falls through and returns False.
     ''' </summary>
     Private Function ReferenceControlExists() As Boolean
-        Dim dqk As Integer, kj As Control
-        For dqk = 1 To _tableList.Count '循环所有的控件.所有控件
-            kj = _tableList.Item(dqk)
-            If kj.Name = Tables.ActiveControl.Name Then
+        Dim i As Integer, ctl As Control
+        For i = 1 To _tableList.Count '循环所有的控件.所有控件
+            ctl = _tableList.Item(i)
+            If ctl.Name = Tables.ActiveControl.Name Then
                 Return True
             End If
-        Next dqk
+        Next i
     End Function
 #End Region
 

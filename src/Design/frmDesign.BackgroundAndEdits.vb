@@ -152,7 +152,7 @@ Partial Public Class frmDesign
         Dim tmpField As Table
         Dim tmpType As String
         Dim r_Field() As DataRow
-        Dim tmpIcon As String
+        Dim propertyName As String
         Dim htag As Hashtable
         Try
             ' Edits are applied only while _editStarted is set.
@@ -161,8 +161,8 @@ Partial Public Class frmDesign
                 If _currentRow > -1 Then
                     ' The first grid column holds the property caption; the Case strings below
                     ' must match those captions exactly.
-                    tmpIcon = F4Grid.Item(_currentRow, 0)
-                    Select Case tmpIcon
+                    propertyName = F4Grid.Item(_currentRow, 0)
+                    Select Case propertyName
                         Case "格式"
                             ' Most properties are written to every table in _tableList, a 1-based
                             ' Collection, so a multiple selection is edited together.

@@ -53,37 +53,37 @@ Partial Public Class frmDesign
     Private Sub SavePages()
         Try
             Dim pdoc As hjxPrinter.Document = New hjxPrinter.DocumentClass
-            Dim pdDefault As hjxPrinter.Page
-            Dim ddnmCopy As Integer = 1
-            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
-                Dim rwCopy As DataRow = _dataSet.Tables("S_Pages").Select("", "FPage")(ddnmStart)
-                ' ddnmCopy holds the 1-based position of the current page, matching the 1-based
-                ' Pages(ddnmStart + 1) used below. If no row matches, it stays 1.
-                If rwCopy.Item("FGuid") = _currentPageRow.Item("FGuid") Then
-                    ddnmCopy = ddnmStart + 1
+            Dim pageSetup As hjxPrinter.Page
+            Dim currentPageNumber As Integer = 1
+            For pageIndex As Integer = 0 To _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
+                Dim pageRow As DataRow = _dataSet.Tables("S_Pages").Select("", "FPage")(pageIndex)
+                ' currentPageNumber holds the 1-based position of the current page, matching the 1-based
+                ' Pages(pageIndex + 1) used below. If no row matches, it stays 1.
+                If pageRow.Item("FGuid") = _currentPageRow.Item("FGuid") Then
+                    currentPageNumber = pageIndex + 1
                 End If
-                pdDefault = New hjxPrinter.PageClass
-                pdDefault.ID = CInt(AppHelpers.ToDoubleOrZero(rwCopy.Item("FPage")))
-                pdDefault.PaperName = rwCopy.Item("FPaperName")
-                pdDefault.PaperSize = rwCopy.Item("FSize")
+                pageSetup = New hjxPrinter.PageClass
+                pageSetup.ID = CInt(AppHelpers.ToDoubleOrZero(pageRow.Item("FPage")))
+                pageSetup.PaperName = pageRow.Item("FPaperName")
+                pageSetup.PaperSize = pageRow.Item("FSize")
                 ' Pixels are converted to millimetres at the current Scale and rounded, then
                 ' converted back to pixels below. Sizes can therefore shift slightly after each
                 ' page setting.
-                pdDefault.PaperWidth = Math.Round(AppHelpers.PixelsToMillimeters(CLng(rwCopy.Item("FWidth")), CShort(Scale)))
-                pdDefault.PaperHeight = Math.Round(AppHelpers.PixelsToMillimeters(CLng(rwCopy.Item("FHeight")), CShort(Scale)))
-                pdDefault.PaperTop = Math.Round(AppHelpers.PixelsToMillimeters(CLng(AppHelpers.ToDoubleOrZero(rwCopy.Item("FTop"))), CShort(Scale)))
-                pdDefault.PaperLeft = Math.Round(AppHelpers.PixelsToMillimeters(CLng(AppHelpers.ToDoubleOrZero(rwCopy.Item("FLeft"))), CShort(Scale)))
+                pageSetup.PaperWidth = Math.Round(AppHelpers.PixelsToMillimeters(CLng(pageRow.Item("FWidth")), CShort(Scale)))
+                pageSetup.PaperHeight = Math.Round(AppHelpers.PixelsToMillimeters(CLng(pageRow.Item("FHeight")), CShort(Scale)))
+                pageSetup.PaperTop = Math.Round(AppHelpers.PixelsToMillimeters(CLng(AppHelpers.ToDoubleOrZero(pageRow.Item("FTop"))), CShort(Scale)))
+                pageSetup.PaperLeft = Math.Round(AppHelpers.PixelsToMillimeters(CLng(AppHelpers.ToDoubleOrZero(pageRow.Item("FLeft"))), CShort(Scale)))
                 ' Any orientation value other than 2, including a missing one, is stored as 1.
-                pdDefault.Orientation = CByte(IIf(AppHelpers.ToDoubleOrZero(rwCopy.Item("FOrientation")) <> 2, 1, 2))
-                pdDefault.DeviceName = AppHelpers.ToStringOrEmpty(rwCopy.Item("FDeviceName"))
-                pdoc.AddPage(pdDefault)
+                pageSetup.Orientation = CByte(IIf(AppHelpers.ToDoubleOrZero(pageRow.Item("FOrientation")) <> 2, 1, 2))
+                pageSetup.DeviceName = AppHelpers.ToStringOrEmpty(pageRow.Item("FDeviceName"))
+                pdoc.AddPage(pageSetup)
             Next
             ' The results for every page are copied back into the S_Pages rows in the same order
             ' they were added.
-            pdoc.PageSetting(ddnmCopy)
-            For ddnmStart As Integer = 0 To _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
-                Dim rwPage As DataRow = _dataSet.Tables("S_Pages").Select("", "FPage")(ddnmStart)
-                Dim pdPage As hjxPrinter.Page = pdoc.Pages(ddnmStart + 1)
+            pdoc.PageSetting(currentPageNumber)
+            For pageIndex As Integer = 0 To _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
+                Dim rwPage As DataRow = _dataSet.Tables("S_Pages").Select("", "FPage")(pageIndex)
+                Dim pdPage As hjxPrinter.Page = pdoc.Pages(pageIndex + 1)
                 ' The row changes are committed together at EndEdit.
                 rwPage.BeginEdit()
                 rwPage.Item("FPaperName") = pdPage.PaperName
@@ -247,12 +247,12 @@ Partial Public Class frmDesign
             ' Tables are stacked in order of their current top, and the topmost one keeps its
             ' position.
             dtLayout.DefaultView.Sort = "FTop"
-            Dim iSp As DataRowView = dtLayout.DefaultView.Item(0)
-            Dim Top As Integer = iSp.Item("FTop")
+            Dim layoutRow As DataRowView = dtLayout.DefaultView.Item(0)
+            Dim Top As Integer = layoutRow.Item("FTop")
             Dim Ctl As Control
             For i As Integer = 0 To dtLayout.DefaultView.Count - 1
-                iSp = dtLayout.DefaultView.Item(i)
-                Dim CtlName As String = iSp.Item("FName")
+                layoutRow = dtLayout.DefaultView.Item(i)
+                Dim CtlName As String = layoutRow.Item("FName")
                 Ctl = Tables(CtlName)
                 Ctl.Top = Top
                 ' Each following table starts exactly at the bottom of the previous one.
@@ -269,39 +269,39 @@ Partial Public Class frmDesign
         If _tableList.Count > 1 Then
             Dim dtLayout As DataTable = CaptureLayout()
             Dim Ctl As Control
-            Dim iRight As DataRow
-            Dim Top As Integer
+            Dim row As DataRow
+            Dim totalHeight As Integer
             ' The lowest bottom edge is read before the view is sorted again by FTop, and the
             ' placing loop below depends on that FTop order.
             dtLayout.DefaultView.Sort = "FBottom Desc"
-            Dim iSp As DataRowView = dtLayout.DefaultView.Item(0)
-            Dim Bottom As Integer = iSp.Item("FBottom")
+            Dim layoutRow As DataRowView = dtLayout.DefaultView.Item(0)
+            Dim Bottom As Integer = layoutRow.Item("FBottom")
 
             dtLayout.DefaultView.Sort = "FTop"
-            iSp = dtLayout.DefaultView.Item(0)
+            layoutRow = dtLayout.DefaultView.Item(0)
 
-            Dim iTop As Integer = iSp.Item("FTop")
+            Dim iTop As Integer = layoutRow.Item("FTop")
             ' Only the total height is needed here, so the unsorted Rows order does not matter.
             For i As Integer = 0 To dtLayout.Rows.Count - 1
-                iRight = dtLayout.Rows(i)
-                Top = Top + iRight.Item("FHeight")
+                row = dtLayout.Rows(i)
+                totalHeight = totalHeight + row.Item("FHeight")
             Next
             ' The gap is the free room between the topmost top and the lowest bottom, shared over
             ' the Count-1 spaces between tables. "/" gives a Double that is rounded when stored in
             ' the Integer. For example, top 100, lowest bottom 500 and three tables of total
             ' height 300 give (500-100-300)/2 = 50.
-            Dim sp As Integer = (Bottom - iTop - Top) / (dtLayout.Rows.Count - 1)
+            Dim gap As Integer = (Bottom - iTop - totalHeight) / (dtLayout.Rows.Count - 1)
             ' When the heights together exceed the span, the gap becomes 0 and the tables are
             ' stacked with no space between them.
-            If sp < 0 Then sp = 0
+            If gap < 0 Then gap = 0
             ' The first table keeps its top, and each later table starts one height plus one gap
             ' below the previous one.
             For i As Integer = 0 To dtLayout.DefaultView.Count - 1
-                iSp = dtLayout.DefaultView.Item(i)
-                Dim CtlName As String = iSp.Item("FName")
+                layoutRow = dtLayout.DefaultView.Item(i)
+                Dim CtlName As String = layoutRow.Item("FName")
                 Ctl = Tables(CtlName)
                 Ctl.Top = iTop
-                iTop += (Ctl.Height + sp)
+                iTop += (Ctl.Height + gap)
                 PositionResizeHandles(Ctl)
             Next
         End If

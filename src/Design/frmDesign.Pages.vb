@@ -195,13 +195,13 @@ DrawPage:
     Private Sub AddPage()
         Dim mRow As DataRow
         Const mPaperName As String = "A4"
-        Dim mHotKey As String
+        Dim pageGuid As String
 
         mRow = _dataSet.Tables("S_Pages").NewRow
         With mRow
             .BeginEdit()
-            mHotKey = BillLayoutSerializer.GuidGenerator.NewGuid
-            .Item("FGuid") = mHotKey
+            pageGuid = BillLayoutSerializer.GuidGenerator.NewGuid
+            .Item("FGuid") = pageGuid
             ' Page numbers come from the MaxIndex counter in S_Ini, not from the row count. A
             ' stored 3 gives page 4, captioned "第4页", and 4 is written back.
             Dim mPageCount As Integer = CInt(Val(BillLayoutSerializer.ReadIniValue(_dataSet.Tables("S_Ini"), "PageInfo", "MaxIndex", 0)) + 1)
@@ -219,7 +219,7 @@ DrawPage:
         _dataSet.Tables("S_Pages").Rows.Add(mRow)
         ' This is the zero-based index of the row just added.
         _currentPage = _dataSet.Tables("S_Pages").Select("", "FPage").Length - 1
-        Call LoadPageBackground(mHotKey)
+        Call LoadPageBackground(pageGuid)
     End Sub
     ''' <summary>
     ''' Returns FileName without its folder and without everything from the first dot after it. For
