@@ -129,7 +129,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -146,7 +146,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -165,7 +165,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -182,7 +182,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -204,7 +204,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -222,7 +222,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -239,7 +239,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -256,7 +256,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
@@ -273,7 +273,7 @@ Partial Public Class frmDesign
                     End If
                 Next i
             Else
-                MsgBox("请选择一个参照控件", 64, BillLayoutSerializer.PromptCaption)
+                MsgBox("请选择一个参照控件", MsgBoxStyle.Information, BillLayoutSerializer.PromptCaption)
             End If
         End If
     End Sub
