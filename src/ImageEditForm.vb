@@ -147,7 +147,7 @@ Friend Class ImageEditForm
         If navigate = Level.Zero Or IsMoveing Then
             Return '为不剪切或位置已确定时直接返回
         End If
-        Dim pt As New Point '鼠标物理点
+        Dim pt As Point '鼠标物理点
         Dim x, y As Integer '虚拟点
         Dim PtLabel As Label '跟随物理点移动的Label
 

@@ -154,16 +154,16 @@ Partial Public Class frmDesign
                 Next
             Case "ToolBar"
                 objMenuItem.Checked = Not objMenuItem.Checked
-                CType(tbTool, System.Windows.Forms.Control).Visible = objMenuItem.Checked
+                tbTool.Visible = objMenuItem.Checked
             Case "ControlBar"
                 objMenuItem.Checked = Not objMenuItem.Checked
-                CType(tbControl, System.Windows.Forms.Control).Visible = objMenuItem.Checked
+                tbControl.Visible = objMenuItem.Checked
             ' Only the check mark changes here; no control is shown or hidden.
             Case "StatusBar"
                 objMenuItem.Checked = Not objMenuItem.Checked
             Case "F4"
                 objMenuItem.Checked = Not objMenuItem.Checked
-                CType(F4Panel, System.Windows.Forms.Control).Visible = objMenuItem.Checked
+                F4Panel.Visible = objMenuItem.Checked
             Case "Exit"
                 Close()
             Case "Windows", "WindowCascade", "WindowTileHor", "WindowTileVer", "WindowArrange", "WindowArrange", "WindowCloseAll", "About", "HelpDoc", "Regist"

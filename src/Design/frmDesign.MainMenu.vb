@@ -12,7 +12,7 @@ Partial Public Class frmDesign
     ''' matching the positions set in PositionResizeHandles.
     ''' </summary>
     Private Sub DragShapeLabel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles aLabels.MouseMove
-        Dim hs As New Label, hC As Point, hSz As Size, hI As Point
+        Dim hs As Label, hC As Point
         If IsEditing Then
             hs = CType(sender, System.Windows.Forms.Label)
             hC = Me.pctBack.PointToClient(System.Windows.Forms.Control.MousePosition)

@@ -37,7 +37,6 @@ Partial Public Class frmDesign
             Dim tagTable As Hashtable, controlType As String
 
             '选控件
-            Dim s As String
             ' The Tag must be a Hashtable. Any other type makes CType throw InvalidCastException.
             ' A Tag of Nothing makes the lookup below throw. Both are caught and shown, and the
             ' grid keeps its previous view.
@@ -45,9 +44,8 @@ Partial Public Class frmDesign
             ' A missing "ControlType" key gives Nothing, and CStr turns that into "". That matches
             ' no named case, so the element gets the Case Else layout.
             controlType = CStr(tagTable("ControlType"))
-            s = controlType
 
-            Select Case s
+            Select Case controlType
                 Case "RowsBox"
                     ' Every branch reads Item(1) of both TableRows and TableCols, so both
                     ' collections must hold an entry at index 1. If either lookup fails, the Catch
@@ -210,7 +208,6 @@ Partial Public Class frmDesign
             ts.HeaderBackColor = Me.BackColor
             ts.HeaderForeColor = Color.Black
             ts.GridLineColor = Color.MediumSeaGreen
-            col = New DataGridTextBoxColumn
             col = New DataGridTextBoxColumn
             col.Width = 70
             ' The key column shows FKeyCaption and is read-only, so only the value column can be

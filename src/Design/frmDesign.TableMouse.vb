@@ -53,7 +53,7 @@ Partial Public Class frmDesign
         Dim cl1 As BillControls.Table = CType(sender, BillControls.Table)
         ' Table拖动中
         If Me.IsEditing And Not Me._dragStartCursor.Equals(Control.MousePosition) Then
-            Dim gp As New Point
+            Dim gp As Point
 
             ' 1. 设置表格位置、改变尺子位置
             gp = Me.pctBack.PointToClient(Control.MousePosition)
@@ -85,7 +85,6 @@ Partial Public Class frmDesign
         c1 = CType(sender, Control)
         ' 处理表格移动鼠标释放事件
         If Me.IsEditing Then
-            p1 = New Point()
             p1 = Me.pctBack.PointToClient(Control.MousePosition)
             p1.Offset(Me.PanOffsetX, Me.PanOffsetY)
             If p1.X < 0 Then p1.X = 0
@@ -155,7 +154,6 @@ Partial Public Class frmDesign
         Dim cl1 As BillControls.Table
         Dim s1 As Label
 
-        s1 = New Label()
         s1 = sender
 
         s1.BringToFront() '所有控件鼠标点击前置
@@ -187,8 +185,6 @@ Partial Public Class frmDesign
         Dim newLocation As Point
         Dim newSize As Size
 
-        s1 = New Label()
-        p1 = New Point()
         ' The layout is marked modified on every handle release, even when no drag took place.
         Me._isDirty = True
         ' 标签拖动结束，调整表格大小
@@ -197,8 +193,6 @@ Partial Public Class frmDesign
             s1 = sender
             p1 = Me.pctBack.PointToClient(Control.MousePosition)
             p1.Offset(Me.PanOffsetX, Me.PanOffsetY)
-            newSize = New Size()
-            newLocation = New Point()
             ' The resize applies to the active table in Tables, not to the table stored in the
             ' handle's Tag.
             c1 = Me.Tables.ActiveControl

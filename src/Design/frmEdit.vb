@@ -59,7 +59,7 @@ Friend Class frmEdit
 
     Private Sub pcb_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pcb.MouseMove
         If CutDirection = CutDirections.None Or blnSelect Then Exit Sub
-        Dim CurrentLocation As New Point
+        Dim CurrentLocation As Point
 
         CurrentLocation = pcb.PointToClient(Control.MousePosition)
         Select Case CutDirection
@@ -194,7 +194,7 @@ Friend Class frmEdit
     Private Sub ShowMsg()
         Try
             Dim tmpMsg As String
-            Dim tmpImage As Image = CType(pcb.Image, Image)
+            Dim tmpImage As Image = pcb.Image
             Dim tmpWidth As Integer
             Dim tmpHeight As Integer
             tmpWidth = tmpImage.Width
