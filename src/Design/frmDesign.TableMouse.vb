@@ -20,9 +20,7 @@ Partial Public Class frmDesign
     Private WithEvents F4Button As Button
     Private WithEvents F4ComboBox As ComboBox
 
-    ' 二、用Shift后用箭头移动
-
-    ' 三、鼠标移动
+    ' 鼠标移动
 
     Private Sub TableMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Tables.MouseDown
         ' Table拖动开始
@@ -126,7 +124,7 @@ Partial Public Class frmDesign
         ' This runs for both a click and the end of a drag, so IsEditing is always cleared on
         ' release.
         c1.BringToFront()   '前置
-        '. 1. 选中标记上色
+        ' 选中标记上色
         ColorTitle(c1)
         SetLabelsFor(c1, True)
     End Sub
@@ -143,10 +141,10 @@ Partial Public Class frmDesign
         '清空表格集合
         Me._tableList = New Collection()
 
-        ' 1. 上色
+        ' 上色
         ColorTitle(c1)
 
-        ' 5.3. 设定有效控件
+        ' 设定有效控件
         PositionResizeHandles(c1)
     End Sub
 
