@@ -32,11 +32,11 @@ Namespace Design
         ''' </summary>
         Private Function FindPayPasswordField(ByRef sTableID As String, ByRef sFieldID As String) As Boolean
             Dim bFound As Boolean = False
-            Dim n1 As Integer
+            Dim n As Integer
             Dim oTable As BillControls.Table
             ' Tables is 1-based; only the first visible pay-password table is used.
-            For n1 = 1 To Me.Tables.Count
-                oTable = Me.Tables(n1)
+            For n = 1 To Me.Tables.Count
+                oTable = Me.Tables(n)
                 If oTable.Tag("ControlType") = "PayPassword" And oTable.Visible Then
                     bFound = True
                     sTableID = oTable.TableID

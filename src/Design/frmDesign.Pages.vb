@@ -67,10 +67,10 @@ Partial Public Class frmDesign
                     GoTo DrawPage
                 End If
                 '解析相对路径
-                Dim mFile1 As IO.FileInfo
+                Dim billFile As IO.FileInfo
                 Dim strBillPath As String
-                mFile1 = New IO.FileInfo(FileName)
-                strBillPath = mFile1.DirectoryName
+                billFile = New IO.FileInfo(FileName)
+                strBillPath = billFile.DirectoryName
                 strBillPath = IIf(Strings.Right(strBillPath, 1) = "\", strBillPath, strBillPath & "\")
                 ' The "BillFilePath\" token stands for the folder of FileName, always ending in a
                 ' backslash. For example, C:\Bills\a.bil turns "BillFilePath\bg.jpg" into
@@ -79,21 +79,21 @@ Partial Public Class frmDesign
                 mFile = New IO.FileInfo(strRealBackImage)
                 If mFile.Exists Then
                     Dim ImgSource As Image = Image.FromFile(mFile.FullName)
-                    Dim fWZWidth As Integer
-                    Dim fWZHeight As Integer
+                    Dim imageWidth As Integer
+                    Dim imageHeight As Integer
                     With ImgSource
                         ' The file's pixel size is rescaled to 96 DPI. For example, 2480 px at 300
                         ' DPI gives 2480 / 300 * 96 = 793.6, which is stored as 794.
-                        fWZWidth = CSng(.Width / .HorizontalResolution * 96)
-                        fWZHeight = CSng(.Height / .VerticalResolution * 96)
+                        imageWidth = CSng(.Width / .HorizontalResolution * 96)
+                        imageHeight = CSng(.Height / .VerticalResolution * 96)
                     End With
-                    ImgX = New Bitmap(fWZWidth, fWZHeight)
+                    ImgX = New Bitmap(imageWidth, imageHeight)
                     g = Graphics.FromImage(ImgX)
                     g.DrawImage(ImgSource, _
                         0, _
                         0, _
-                        fWZWidth, _
-                        fWZHeight)
+                        imageWidth, _
+                        imageHeight)
                     ImgSource.Dispose()
                     g.Dispose()
                     g = Graphics.FromImage(_backBitmap)
@@ -134,28 +134,28 @@ Partial Public Class frmDesign
                         SaveBackgroundImage(pageGuid, _backBitmap)
                     Else
                         '解析相对路径
-                        Dim mFile1 As IO.FileInfo
+                        Dim billFile As IO.FileInfo
                         Dim strBillPath As String
-                        mFile1 = New IO.FileInfo(FileName)
-                        strBillPath = mFile1.DirectoryName
+                        billFile = New IO.FileInfo(FileName)
+                        strBillPath = billFile.DirectoryName
                         strBillPath = IIf(Strings.Right(strBillPath, 1) = "\", strBillPath, strBillPath & "\")
                         strBackImage = Replace(strBackImage, "BillFilePath\", strBillPath)
                         mFile = New IO.FileInfo(strBackImage)
                         If mFile.Exists Then
                             Dim ImgSource As Image = Image.FromFile(mFile.FullName)
-                            Dim fWZWidth As Integer
-                            Dim fWZHeight As Integer
+                            Dim imageWidth As Integer
+                            Dim imageHeight As Integer
                             With ImgSource
-                                fWZWidth = CSng(.Width / .HorizontalResolution * 96)
-                                fWZHeight = CSng(.Height / .VerticalResolution * 96)
+                                imageWidth = CSng(.Width / .HorizontalResolution * 96)
+                                imageHeight = CSng(.Height / .VerticalResolution * 96)
                             End With
-                            ImgX = New Bitmap(fWZWidth, fWZHeight)
+                            ImgX = New Bitmap(imageWidth, imageHeight)
                             g = Graphics.FromImage(ImgX)
                             g.DrawImage(ImgSource, _
                                 0, _
                                 0, _
-                                fWZWidth, _
-                                fWZHeight)
+                                imageWidth, _
+                                imageHeight)
                             ImgSource.Dispose()
                             g.Dispose()
                             g = Graphics.FromImage(_backBitmap)
@@ -227,20 +227,20 @@ DrawPage:
     ''' FileName is returned unchanged.
     ''' </summary>
     Private Function GetFileBaseName() As String
-        Dim strTmp1 As String   '路径名
+        Dim filePath As String   '路径名
         Dim intPos As Integer
         Dim intDot As Integer
-        strTmp1 = Replace(FileName, "/", "\")
-        intPos = InStrRev(strTmp1, "\")
+        filePath = Replace(FileName, "/", "\")
+        intPos = InStrRev(filePath, "\")
         If intPos <= 0 Then
             Return FileName
         End If
-        intDot = InStr(intPos + 1, strTmp1, ".")
+        intDot = InStr(intPos + 1, filePath, ".")
         ' A result of 0 means no dot was found, so the rest of the name is returned whole.
         If intDot <= intPos Then
-            Return Mid(strTmp1, intPos + 1)
+            Return Mid(filePath, intPos + 1)
         Else
-            Return Mid(strTmp1, intPos + 1, intDot - intPos - 1)
+            Return Mid(filePath, intPos + 1, intDot - intPos - 1)
         End If
     End Function
     ''' <summary>

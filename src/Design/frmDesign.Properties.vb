@@ -181,10 +181,10 @@ Partial Public Class frmDesign
             F4Grid.DataSource = _f4Table.DefaultView
             F4Grid.Refresh()
             Exit Sub
-        Catch e1 As Exception
+        Catch ex As Exception
             ' Errors are shown, not rethrown. Rows written before the failure keep their new
             ' values, while the filter and data source stay as they were.
-            AppHelpers.ShowMessage(e1.Message, e1.StackTrace)
+            AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         End Try
     End Sub
 
@@ -237,8 +237,8 @@ Partial Public Class frmDesign
             ' throw ArgumentException, which is caught and shown.
             F4Grid.TableStyles.Add(ts)
 
-        Catch e1 As Exception
-            AppHelpers.ShowMessage(e1.Message, e1.StackTrace)
+        Catch ex As Exception
+            AppHelpers.ShowMessage(ex.Message, ex.StackTrace)
         End Try
     End Sub
 
