@@ -19,8 +19,8 @@ Friend Class ImageEditForm
 
 #Region "参数定义"
 
-    Private navigate As Level = Level.Zero '裁剪方向，默认不裁剪
-    Private IsMoveing As Boolean = False '裁剪位置是否已确定
+    Private cutSide As Level = Level.Zero '裁剪方向，默认不裁剪
+    Private IsCutFixed As Boolean = False '裁剪位置是否已确定
     Private OldPic As Bitmap '原始图片
 
 #End Region
@@ -144,7 +144,7 @@ Friend Class ImageEditForm
     Private Sub pcb_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pcb.MouseMove
         ' The guide follows the mouse only when a side is chosen and its position is not yet
         ' fixed. Once fixed, it stays put for the double-click.
-        If navigate = Level.Zero Or IsMoveing Then
+        If cutSide = Level.Zero Or IsCutFixed Then
             Return '为不剪切或位置已确定时直接返回
         End If
         Dim pt As Point '鼠标物理点
@@ -152,7 +152,7 @@ Friend Class ImageEditForm
         Dim PtLabel As Label '跟随物理点移动的Label
 
         pt = pcb.PointToClient(Control.MousePosition) '设置pt为鼠标坐标
-        Select Case navigate
+        Select Case cutSide
             Case Level.One '顶部裁剪
                 labSelect.Size = New Size(pcb.Width, 1)
                 labSelect.Location = New Point(0, pt.Y)
@@ -194,7 +194,7 @@ Friend Class ImageEditForm
 
     '#### 鼠标双击 ####
     Private Sub pcb_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles pcb.DoubleClick
-        If IsMoveing = False Then
+        If IsCutFixed = False Then
             Return
         End If
 
@@ -208,10 +208,10 @@ Friend Class ImageEditForm
     Private Sub labSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles labSelect.Click
         ' The click lands on the guide label itself, which sits under the cursor because it
         ' follows the mouse.
-        If navigate = Level.Zero Or IsMoveing Then
+        If cutSide = Level.Zero Or IsCutFixed Then
             Return
         End If
-        IsMoveing = True
+        IsCutFixed = True
     End Sub
 
 #End Region
@@ -226,7 +226,7 @@ Friend Class ImageEditForm
             End If
             ' The snapshot doubles as the undo image, so a crop can be undone once.
             myPic = New Bitmap(Me.pcb.Image)
-            Select Case navigate
+            Select Case cutSide
                 Case Level.One
                     ' Guide coordinates are used as image pixels. This holds only because pcb is
                     ' always resized to its image. For example, a 336×208 picture with the guide
@@ -260,39 +260,39 @@ Friend Class ImageEditForm
 
 #Region "RadioButton选择事件"
     ''' <summary>
-    ''' Every handler calls IfIsMoveing on both check and uncheck, so changing sides always releases
+    ''' Every handler calls ReleaseCutLine on both check and uncheck, so changing sides always releases
     ''' a fixed guide.
     ''' </summary>
     Private Sub LeftClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftCut.CheckedChanged
         If LeftCut.Checked Then
-            navigate = Level.Three
+            cutSide = Level.Three
         End If
-        IfIsMoveing()
+        ReleaseCutLine()
     End Sub
     Private Sub BottomClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomCut.CheckedChanged
         If BottomCut.Checked Then
-            navigate = Level.Two
+            cutSide = Level.Two
         End If
-        IfIsMoveing()
+        ReleaseCutLine()
     End Sub
     Private Sub TopClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopCut.CheckedChanged
         If TopCut.Checked Then
-            navigate = Level.One
+            cutSide = Level.One
         End If
-        IfIsMoveing()
+        ReleaseCutLine()
     End Sub
     Private Sub NoCutClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles NoCut.CheckedChanged
         '不裁剪
         If NoCut.Checked Then
-            navigate = Level.Zero
+            cutSide = Level.Zero
         End If
-        IfIsMoveing()
+        ReleaseCutLine()
     End Sub
     Private Sub RightClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightCut.CheckedChanged
         If RightCut.Checked Then
-            navigate = Level.Four
+            cutSide = Level.Four
         End If
-        IfIsMoveing()
+        ReleaseCutLine()
     End Sub
 #End Region
 
@@ -334,10 +334,10 @@ Friend Class ImageEditForm
     End Sub
 #End Region
 
-    Private Sub IfIsMoveing()
+    Private Sub ReleaseCutLine()
         Me.labSelect.Visible = False
         Me.labDirection.Visible = False
-        IsMoveing = False
+        IsCutFixed = False
     End Sub
 
 #End Region
