@@ -267,7 +267,7 @@ namespace design
                 fc4d.Show();
                 // The handler is attached after Show, so it first fires when the keyword form is
                 // later hidden.
-                fc4d.VisibleChanged += new EventHandler(Form01_VisibleChanged);
+                fc4d.VisibleChanged += new EventHandler(Form6_VisibleChanged);
             }
             catch (Exception)
             {
@@ -289,7 +289,7 @@ namespace design
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>
-        private void Form01_VisibleChanged(object sender, EventArgs e)
+        private void Form6_VisibleChanged(object sender, EventArgs e)
         {
             Form6 f = (Form6)sender;
             // The settings are taken over only when the form hides, not when it first shows.
@@ -342,7 +342,7 @@ namespace design
         }
 
         //take over the search settings once the settings form is hidden
-        private void Form00_VisibleChanged(object sender, EventArgs e)
+        private void Form5_VisibleChanged(object sender, EventArgs e)
         {
             Form5 f = (Form5)sender;
 
@@ -378,7 +378,7 @@ namespace design
         }
 
         //follows the function for continuation of the harvesting when user clicks on the button 'ok'
-        private void Form_VisibleChanged(object sender, EventArgs e)
+        private void filter_VisibleChanged(object sender, EventArgs e)
         {
             filter f = (filter)sender;
 
@@ -500,7 +500,7 @@ namespace design
                     e.Cancel = true;
                     feedback feed = new feedback();
                     feed.Show();
-                    feed.VisibleChanged += new EventHandler(Form9_VisibleChanged);
+                    feed.VisibleChanged += new EventHandler(feedback_VisibleChanged);
 
 
 
@@ -521,7 +521,7 @@ namespace design
             }
         }
 
-        private void Form9_VisibleChanged(object sender, EventArgs e)
+        private void feedback_VisibleChanged(object sender, EventArgs e)
         {
             feedback o = (feedback)sender;
 
@@ -637,8 +637,8 @@ namespace design
                 if (ds.Tables[0].Rows.Count > 0)
                 {
                     // Checked here so no table picker opens while a run is active.
-                    // dbv_VisibleChanged checks again because RunWorkerAsync throws when the
-                    // worker is busy.
+                    // databaseviewer_VisibleChanged checks again because RunWorkerAsync throws when
+                    // the worker is busy.
                     if (backgroundWorker4.IsBusy == true)
                     {
                         MessageBoxEx.Show(this, "Extraction from another database is in progress.Please wait....", "Database_Alert");
@@ -654,7 +654,7 @@ namespace design
                         form.cmb1.Text = ds.Tables[0].Rows[0].ItemArray[0].ToString();
 
                         form.Show();
-                        form.VisibleChanged += new EventHandler(dbv_VisibleChanged);
+                        form.VisibleChanged += new EventHandler(databaseviewer_VisibleChanged);
                     }
                 }
             }
@@ -664,7 +664,7 @@ namespace design
             }
         }
 
-        private void dbv_VisibleChanged(object sender, EventArgs e)
+        private void databaseviewer_VisibleChanged(object sender, EventArgs e)
         {
             try
             {
@@ -1180,7 +1180,7 @@ namespace design
                         // The first table is preselected in the picker.
                         form.cmb1.Text = ds.Tables[0].Rows[0].ItemArray[0].ToString();
                         form.Show();
-                        form.VisibleChanged += new EventHandler(dbv_VisibleChanged);
+                        form.VisibleChanged += new EventHandler(databaseviewer_VisibleChanged);
                     }
                 }
             }

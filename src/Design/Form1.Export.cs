@@ -80,7 +80,7 @@ namespace design
             f5.Show();
             // The handler is attached after Show, so the opening of the settings dialog does not
             // reach it; it runs only on later visibility changes, such as the dialog being hidden.
-            f5.VisibleChanged += new EventHandler(Form00_VisibleChanged);
+            f5.VisibleChanged += new EventHandler(Form5_VisibleChanged);
         }
 #endregion Setting
         #region Filter
@@ -130,7 +130,7 @@ namespace design
 
             // Attached after Show, so only later visibility changes of the filter dialog, such as
             // hiding it, reach this handler.
-            ft.VisibleChanged += new EventHandler(Form_VisibleChanged);
+            ft.VisibleChanged += new EventHandler(filter_VisibleChanged);
         }
 
         #endregion Filter

@@ -69,7 +69,7 @@ namespace design
                         dbv.cmb1.Items.Add(row[2].ToString());
                     }
                     dbv.Show();
-                    dbv.VisibleChanged += new EventHandler(dbv_VisibleChanged);
+                    dbv.VisibleChanged += new EventHandler(databaseviewer_VisibleChanged);
                     con1.Close();
                 }
                 else
