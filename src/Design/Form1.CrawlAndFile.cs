@@ -217,20 +217,20 @@ namespace design
             {
                 if (gurlcount > 0)
                 {
-                    int num1 = 0;
+                    int examined = 0;
                     for (int index = bck1; index < gurlcount; index++)
                     {
-                        num1++;
+                        examined++;
                         if (maill[index] != null || ph[index] != null)
                         {
-                            int num2 = dataGridViewX1.Rows.Count;
+                            int newrow = dataGridViewX1.Rows.Count;
                             ++gnm1;
                             dataGridViewX1.Rows.Add(gnm1, gurl[index], maill[index], ph[index]);
-                            dataGridViewX1.Rows[num2].Selected = true;
-                            dataGridViewX1.FirstDisplayedScrollingRowIndex = num2;
+                            dataGridViewX1.Rows[newrow].Selected = true;
+                            dataGridViewX1.FirstDisplayedScrollingRowIndex = newrow;
                         }
                     }
-                    bck1 = bck1 + num1;
+                    bck1 = bck1 + examined;
                 }
             }
             catch (Exception)
@@ -278,22 +278,22 @@ namespace design
                 // Adds entries that arrived after the last progress event was handled.
                 for (int index = bck1; index < gurlcount; index++)
                 {
-                    int num2 = dataGridViewX1.Rows.Count;
+                    int newrow = dataGridViewX1.Rows.Count;
                     if (maill[index] != null || ph[index] != null)
                     {
                         ++gnm1;
 
                         dataGridViewX1.Rows.Add(gnm1, gurl[index], maill[index], ph[index]);
 
-                        dataGridViewX1.Rows[num2].Selected = true;
-                        dataGridViewX1.FirstDisplayedScrollingRowIndex = num2;
+                        dataGridViewX1.Rows[newrow].Selected = true;
+                        dataGridViewX1.FirstDisplayedScrollingRowIndex = newrow;
                     }
                 }
             }
-            // num5 is one less than Rows.Count, matching the export, which leaves the last grid
+            // records is one less than Rows.Count, matching the export, which leaves the last grid
             // row out.
-            int num5 = int.Parse(dataGridViewX1.Rows.Count.ToString());
-            num5--;
+            int records = int.Parse(dataGridViewX1.Rows.Count.ToString());
+            records--;
             // The free-mode messages are skipped after Stop, because fnames1 or fnamest1 is then
             // "end".
             if (reg == false && fnames1 != "end" && fnamest1 != "end")
@@ -310,13 +310,13 @@ namespace design
                 else
                 {
                     listBox4.Items.Clear();
-                    if (num5 == 0)
+                    if (records == 0)
                     {
                         MessageBoxEx.Show(this, "No email found", "Website_Alert");
                     }
                     else
                     {
-                        DialogResult result = MessageBoxEx.Show(this, "Records found" + num5 + ".\r\nDo you want to Save Results?", "Website_Alert", MessageBoxButtons.YesNo);
+                        DialogResult result = MessageBoxEx.Show(this, "Records found" + records + ".\r\nDo you want to Save Results?", "Website_Alert", MessageBoxButtons.YesNo);
                         if (result == DialogResult.Yes)
                         {
                             buttonX3.PerformClick();
@@ -341,10 +341,10 @@ namespace design
                 zcount = 0;
                 if (reg == true)
                 {
-                    if (num5 > 0)
+                    if (records > 0)
                     {
                         listBox4.Items.Clear();
-                        DialogResult result = MessageBoxEx.Show(this, "Records found  " + num5 + " \r\nDo you want to Save Results?", "Website_Alert", MessageBoxButtons.YesNo);
+                        DialogResult result = MessageBoxEx.Show(this, "Records found  " + records + " \r\nDo you want to Save Results?", "Website_Alert", MessageBoxButtons.YesNo);
                         if (result == DialogResult.Yes)
                         {
                             buttonX3.PerformClick();
@@ -586,20 +586,20 @@ namespace design
                     }
                     else
                     {
-                        Form2 jssForm2 = new Form2();
+                        Form2 f2 = new Form2();
                         // Header line, with a comma after every column except the last.
                         for (int m = 0; m < dataGridViewX1.Columns.Count; m++)
                         {
                             if (m == dataGridViewX1.Columns.Count - 1)
                             {
-                                jssForm2.sb.Append(this.dataGridViewX1.Columns[m].HeaderText);
+                                f2.sb.Append(this.dataGridViewX1.Columns[m].HeaderText);
                             }
                             else
                             {
-                                jssForm2.sb.Append(this.dataGridViewX1.Columns[m].HeaderText + ',');
+                                f2.sb.Append(this.dataGridViewX1.Columns[m].HeaderText + ',');
                             }
                         }
-                        jssForm2.sb.Append("\r\n");
+                        f2.sb.Append("\r\n");
                         // A null cell still writes its comma, or nothing in the last column, so
                         // the columns stay aligned.
                         for (int i = 0; i < this.dataGridViewX1.Rows.Count - 1; i++)
@@ -611,29 +611,29 @@ namespace design
                                     if (this.dataGridViewX1.Rows[i].Cells[j].Value != null)
                                     {
 
-                                        jssForm2.sb.Append(this.dataGridViewX1.Rows[i].Cells[j].Value.ToString());
+                                        f2.sb.Append(this.dataGridViewX1.Rows[i].Cells[j].Value.ToString());
                                     }
                                     else
                                     {
 
-                                        jssForm2.sb.Append("");
+                                        f2.sb.Append("");
                                     }
                                 }
                                 else
                                 {
                                     if (this.dataGridViewX1.Rows[i].Cells[j].Value != null)
                                     {
-                                        jssForm2.sb.Append(this.dataGridViewX1.Rows[i].Cells[j].Value.ToString() + ',');
+                                        f2.sb.Append(this.dataGridViewX1.Rows[i].Cells[j].Value.ToString() + ',');
                                     }
                                     else
                                     {
-                                        jssForm2.sb.Append(',');
+                                        f2.sb.Append(',');
                                     }
                                 }
                             }
-                            jssForm2.sb.Append("\r\n");
+                            f2.sb.Append("\r\n");
                         }
-                        jssForm2.Show();
+                        f2.Show();
                     }
 
                 }
@@ -703,11 +703,11 @@ namespace design
         private void backgroundWorker3_DoWork(object sender, DoWorkEventArgs e)
         {
 
-            num10 = 0;
+            filerownum = 0;
             lexp = true;
             int b = 0;
             lfwait = 0;
-            BackgroundWorker wrk5 = (BackgroundWorker)sender;
+            BackgroundWorker wrk3 = (BackgroundWorker)sender;
             try
             {
                 echeck = 0;
@@ -730,14 +730,14 @@ namespace design
                             buttonX27.BeginInvoke((MethodInvoker)delegate { buttonX27.Visible = true; });
 
                             lfwait = 1;
-                            wrk5.ReportProgress(100);
+                            wrk3.ReportProgress(100);
 
                             System.Threading.Thread.Sleep(25);
                         }
                         catch (Exception em)
                         {
                             lfwait = 1;
-                            wrk5.ReportProgress(100);
+                            wrk3.ReportProgress(100);
 
                             System.Threading.Thread.Sleep(25);
                         }
@@ -757,8 +757,8 @@ namespace design
                             {
                                 for (int j1 = 0; j1 < table.Columns.Count; j1++)
                                 {
-                                    Match mtch89 = r.Match(table.Rows[i1].ItemArray[j1].ToString());
-                                    if (mtch89.Success)
+                                    Match cellmatch = r.Match(table.Rows[i1].ItemArray[j1].ToString());
+                                    if (cellmatch.Success)
                                     {
 
                                         // The break leaves only the current column loop. Later
@@ -778,7 +778,7 @@ namespace design
                                                 break;
                                             else
                                             {
-                                                wrk5.ReportProgress(num, mtch89.Value);
+                                                wrk3.ReportProgress(num, cellmatch.Value);
                                                 System.Threading.Thread.Sleep(25);
                                             }
                                         }
@@ -792,11 +792,11 @@ namespace design
                         lfwait = 0;
                         text = File.ReadAllLines(filename);
                         // Unlike the workbook path, every match on a line is reported.
-                        foreach (string str1 in text)
+                        foreach (string line in text)
                         {
-                            if (str1 != null)
+                            if (line != null)
                             {
-                                MatchCollection mtcc = r.Matches(str1);
+                                MatchCollection mtcc = r.Matches(line);
                                 foreach (Match Mtch in mtcc)
                                 {
                                     // The break leaves only this line's matches, and each later
@@ -810,7 +810,7 @@ namespace design
                                     if (lfg == "end")
                                         break;
 
-                                    wrk5.ReportProgress(num, Mtch.Value);
+                                    wrk3.ReportProgress(num, Mtch.Value);
                                 }
 
                             }
@@ -827,11 +827,11 @@ namespace design
 
 
         /// <summary>
-        /// num10 numbers the rows shown in the grid, separately from num in the worker.
+        /// filerownum numbers the rows shown in the grid, separately from num in the worker.
         /// </summary>
         private void backgroundWorker3_ProgressChanged(object sender, ProgressChangedEventArgs e)
         {
-            int num1;
+            int row;
             // The loading report is the one without an address: lfwait may already be 2 when it arrives.
             if (e.UserState == null)
                 buttonX27.Visible = true;
@@ -839,18 +839,18 @@ namespace design
             {
                 buttonX27.Visible = false;
                 labelX4.Visible = true;
-                ++num10;
+                ++filerownum;
 
-                dataGridViewX2.Rows.Add(num10, e.UserState);
+                dataGridViewX2.Rows.Add(filerownum, e.UserState);
                 try
                 {
-                    num1 = dataGridViewX2.Rows.Count;
+                    row = dataGridViewX2.Rows.Count;
                     // Scrolls to and selects the newest row.
-                    if (num1 > 2)
+                    if (row > 2)
                     {
-                        num1 = num1 - 1;
-                        dataGridViewX2.Rows[num1].Selected = true;
-                        dataGridViewX2.FirstDisplayedScrollingRowIndex = num1;
+                        row = row - 1;
+                        dataGridViewX2.Rows[row].Selected = true;
+                        dataGridViewX2.FirstDisplayedScrollingRowIndex = row;
                     }
                 }
                 catch (Exception em)

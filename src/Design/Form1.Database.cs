@@ -263,11 +263,11 @@ namespace design
             {
                 //load add keywords enter keywords form
                 //form post to add keywords enter keywords form
-                Form6 fc4d = new Form6();
-                fc4d.Show();
+                Form6 f6 = new Form6();
+                f6.Show();
                 // The handler is attached after Show, so it first fires when the keyword form is
                 // later hidden.
-                fc4d.VisibleChanged += new EventHandler(Form6_VisibleChanged);
+                f6.VisibleChanged += new EventHandler(Form6_VisibleChanged);
             }
             catch (Exception)
             {

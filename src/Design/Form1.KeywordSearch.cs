@@ -387,7 +387,7 @@ namespace design
 
                         // The Google search template asks for 100 results per page, with the query
                         // inserted at {0}.
-                        string file11 = "http://www.google.com/search?num=100&q={0}&btnG=Search";
+                        string googletemplate = "http://www.google.com/search?num=100&q={0}&btnG=Search";
                         Thread.Sleep(2);
                         int linkz;
                         linkz = 0;
@@ -467,7 +467,7 @@ namespace design
                                             }
                                             fg = url;
                                             url = "email id in" + url;
-                                            search = string.Format(file11, url);
+                                            search = string.Format(googletemplate, url);
 
                                             try
                                             {

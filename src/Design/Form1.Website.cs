@@ -11,7 +11,7 @@ namespace design
         public string[] keywords = new string[100];
         int acount = 4;
 
-        int num10 = 0;
+        int filerownum = 0;
  
 
         string poolstring = "";
