@@ -292,7 +292,7 @@ namespace design
             }
             // records is one less than Rows.Count, matching the export, which leaves the last grid
             // row out.
-            int records = int.Parse(dataGridViewX1.Rows.Count.ToString());
+            int records = dataGridViewX1.Rows.Count;
             records--;
             // The free-mode messages are skipped after Stop, because fnames1 or fnamest1 is then
             // "end".
