@@ -541,7 +541,7 @@ namespace design
 
 
         /// <summary>
-        /// Load dataGridViewX5 aka web output 
+        /// Load dataGridViewX5 aka verify output 
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>
@@ -560,7 +560,7 @@ namespace design
 
         }
         /// <summary>
-        /// Load dataGridViewX6 aka database output 
+        /// Load dataGridViewX6 aka POP3 output 
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>

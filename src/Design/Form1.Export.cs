@@ -507,7 +507,7 @@ namespace design
             
         }
 
-        #region Website Export
+        #region Database Export
         /// <summary>
         /// Writes only column 1 of dataGridViewX4, one value per line under its header.
         /// </summary>
@@ -746,7 +746,7 @@ namespace design
                 f2.Show();
             }
         }
-#endregion Website Export
+#endregion Database Export
         #endregion Text
 
     }

@@ -511,8 +511,8 @@ namespace design
         }
 
         /// <summary>
-        /// Stops a running keyword search. It re-enables the search buttons and asks both workers
-        /// to cancel.
+        /// Stops a running verification and clears its grid. It re-enables the verify buttons and
+        /// asks both workers to cancel.
         /// </summary>
         private void buttonX56_Click(object sender, EventArgs e)
         {
@@ -527,7 +527,7 @@ namespace design
                 textBoxX7.Text = "";
                 buttonX54.Visible = true;
                 vstop = "true";
-                // A "Resume" caption means the search is paused. locker1.Set() releases anything
+                // A "Resume" caption means the verification is paused. locker1.Set() releases anything
                 // waiting on locker1, so a paused worker is no longer held, and the caption goes
                 // back to "Pause".
                 if (buttonX38.Text == "Resume")
