@@ -596,7 +596,6 @@ string pm1=pm.ToString();
 string sfa=pm1.Substring (pm1.Length-1, 1);
 int b=int.Parse(sfa);
 string pm2=pm1.Remove (pm1.Length-1);
-      string pm4 = pm2.ToString();
 
 	  try
 	  {
@@ -611,7 +610,7 @@ string pm2=pm1.Remove (pm1.Length-1);
             HttpWebRequest request;
 
             Regex myRegex = new Regex(@"([a-zA-Z0-9_\-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)");
-            request = (HttpWebRequest)WebRequest.Create(pm4);
+            request = (HttpWebRequest)WebRequest.Create(pm2);
             request.AllowWriteStreamBuffering = false;
                         request.Proxy = null;
                         request.Headers.Clear();
@@ -699,7 +698,7 @@ string pm2=pm1.Remove (pm1.Length-1);
                                     m2 = m2.Replace('"', ' ');
 
                                 }
-                                if (pm4.Contains("dogpile.co") || pm4.Contains("yahoo.co"))
+                                if (pm2.Contains("dogpile.co") || pm2.Contains("yahoo.co"))
                                 {
                                     if (m2.Contains("http%3a"))
                                     {
@@ -737,7 +736,7 @@ string pm2=pm1.Remove (pm1.Length-1);
                                     
                                     m2 = m2.Remove(0, 5);
                                 }
-                                if (!pm4.Contains("skymem") || m2.Contains("document.aspx"))
+                                if (!pm2.Contains("skymem") || m2.Contains("document.aspx"))
                                 {
                                     for (int i1 = 0; i1 <= jcount; i1++)
                                         if (urls[i1] == m2)
