@@ -949,7 +949,6 @@ namespace design
                     for (int ff = this.bckd; ff < emaildbcount; ff++)
                     {
                         x++;
-                        int count1 = this.dataGridViewX4.Rows.Count;
                         int number = ff + 1;
                         this.dataGridViewX4.Rows.Add(new object[] { number, emaildb[ff], phdb[ff] });
                     }

@@ -742,7 +742,6 @@ namespace design
                 if (mailcount > 0)
                 {
 
-                    bool result = true;
                     mailMan.EnableEvents = true;
                     Chilkat.StringArray uidlArr = null;
                     bw.ReportProgress(pvalue);

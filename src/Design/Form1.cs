@@ -41,7 +41,6 @@ stlab = 1;
                         Regex myRegex2 = new Regex(strRegex2);
 visited++;
                         MatchCollection matches2 = myRegex2.Matches(myString);
-                        int count = 0;
                         #region  phnumbers
 
                         if (phextract == true)
@@ -215,7 +214,6 @@ gurl[gurlcount] = ur;
                                         break;
 										}
                                     }
-                                    int f1 = 0;
                                 string m2 = " ";
                                     string ff = " ";
 
@@ -656,11 +654,9 @@ string pm2=pm1.Remove (pm1.Length-1);
                 dlink = 0;
                 foreach (Match m3 in matches3)
                 {
-                    int flag1 = 0;
                     string m2 = " ";
                     m2 = m3.Value;
                     
-                   String f=" ";
                     int cp = 0;
                     Match result1= x.Match(m2);
                     if (((m2.Contains("ask.com") == false) && (m2.Contains("google.co") == false) && (m2.Contains("yahoo.co") == false)))
@@ -670,7 +666,6 @@ string pm2=pm1.Remove (pm1.Length-1);
                         {
                             if (result1.Success == true && !m2.Contains(".exe") && !m2.Contains(".zip"))
                             {
-                                int d1 = 0;
 
                                 if (m2.Contains("/url?q="))
                                 {
