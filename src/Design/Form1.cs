@@ -41,7 +41,6 @@ stlab = 1;
                         Regex myRegex2 = new Regex(strRegex2);
 visited++;
                         MatchCollection matches2 = myRegex2.Matches(myString);
-                        int count = 0;
                         #region  phnumbers
 
                         if (phextract == true)
@@ -215,7 +214,6 @@ gurl[gurlcount] = ur;
                                         break;
 										}
                                     }
-                                    int f1 = 0;
                                 string m2 = " ";
                                     string ff = " ";
 
@@ -596,7 +594,6 @@ string pm1=pm.ToString();
 string sfa=pm1.Substring (pm1.Length-1, 1);
 int b=int.Parse(sfa);
 string pm2=pm1.Remove (pm1.Length-1);
-      string pm4 = pm2.ToString();
 
 	  try
 	  {
@@ -611,7 +608,7 @@ string pm2=pm1.Remove (pm1.Length-1);
             HttpWebRequest request;
 
             Regex myRegex = new Regex(@"([a-zA-Z0-9_\-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)");
-            request = (HttpWebRequest)WebRequest.Create(pm4);
+            request = (HttpWebRequest)WebRequest.Create(pm2);
             request.AllowWriteStreamBuffering = false;
                         request.Proxy = null;
                         request.Headers.Clear();
@@ -657,11 +654,9 @@ string pm2=pm1.Remove (pm1.Length-1);
                 dlink = 0;
                 foreach (Match m3 in matches3)
                 {
-                    int flag1 = 0;
                     string m2 = " ";
                     m2 = m3.Value;
                     
-                   String f=" ";
                     int cp = 0;
                     Match result1= x.Match(m2);
                     if (((m2.Contains("ask.com") == false) && (m2.Contains("google.co") == false) && (m2.Contains("yahoo.co") == false)))
@@ -671,7 +666,6 @@ string pm2=pm1.Remove (pm1.Length-1);
                         {
                             if (result1.Success == true && !m2.Contains(".exe") && !m2.Contains(".zip"))
                             {
-                                int d1 = 0;
 
                                 if (m2.Contains("/url?q="))
                                 {
@@ -699,7 +693,7 @@ string pm2=pm1.Remove (pm1.Length-1);
                                     m2 = m2.Replace('"', ' ');
 
                                 }
-                                if (pm4.Contains("dogpile.co") || pm4.Contains("yahoo.co"))
+                                if (pm2.Contains("dogpile.co") || pm2.Contains("yahoo.co"))
                                 {
                                     if (m2.Contains("http%3a"))
                                     {
@@ -737,7 +731,7 @@ string pm2=pm1.Remove (pm1.Length-1);
                                     
                                     m2 = m2.Remove(0, 5);
                                 }
-                                if (!pm4.Contains("skymem") || m2.Contains("document.aspx"))
+                                if (!pm2.Contains("skymem") || m2.Contains("document.aspx"))
                                 {
                                     for (int i1 = 0; i1 <= jcount; i1++)
                                         if (urls[i1] == m2)

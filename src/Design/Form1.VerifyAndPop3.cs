@@ -69,7 +69,7 @@ namespace design
                         dbv.cmb1.Items.Add(row[2].ToString());
                     }
                     dbv.Show();
-                    dbv.VisibleChanged += new EventHandler(dbv_VisibleChanged);
+                    dbv.VisibleChanged += new EventHandler(databaseviewer_VisibleChanged);
                     con1.Close();
                 }
                 else
@@ -742,7 +742,6 @@ namespace design
                 if (mailcount > 0)
                 {
 
-                    bool result = true;
                     mailMan.EnableEvents = true;
                     Chilkat.StringArray uidlArr = null;
                     bw.ReportProgress(pvalue);
