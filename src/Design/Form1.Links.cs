@@ -428,13 +428,15 @@ namespace design
                                     }
                                 }
                                 excelReader.Close();
-                                stream.Close();
                             }
                             catch (Exception ex2)
                             {
-                                if (stream != null) stream.Close();
                                 DevComponents.DotNetBar.MessageBoxEx.Show(this, "Please check the file exist or open,if open ,please close the file and continue..", "Website_Alert");
                              }
+                            finally
+                            {
+                                if (stream != null) stream.Close();
+                            }
                         }
                         else
                         {

@@ -70,7 +70,6 @@ namespace design
                     }
                     dbv.Show();
                     dbv.VisibleChanged += new EventHandler(databaseviewer_VisibleChanged);
-                    con1.Close();
                 }
                 else
                 {
